@@ -24,7 +24,7 @@ Public Class Duplicate_CAN_ID_Messagebox
         Dim value As Long
         TB_CAN_ID.BackColor = Drawing.SystemColors.Window
 
-        Dim result As Boolean = HEX_DEC_CHECK(TB_CAN_ID.Text, value)
+        Dim result As Boolean = Form1.HEX_DEC_CHECK(TB_CAN_ID.Text, value)
         If result = True Then
             TB_CAN_ID.BackColor = Drawing.SystemColors.Window
             ' Re-run the range check so a well-formed number is also held to the 11-bit or 29-bit
@@ -44,7 +44,7 @@ Public Class Duplicate_CAN_ID_Messagebox
 
         Dim id As Long
         ' If the text does not parse, id stays 0 and no range warning appears.
-        Dim canid_is_hex As Boolean = HEX_DEC_CHECK(TB_CAN_ID.Text, id)
+        Dim canid_is_hex As Boolean = Form1.HEX_DEC_CHECK(TB_CAN_ID.Text, id)
         If CB_Extended.Checked = True Then
 
 
@@ -65,34 +65,6 @@ Public Class Duplicate_CAN_ID_Messagebox
             End If
         End If
     End Sub
-
-    Private Function HEX_DEC_CHECK(ByVal text As String, ByRef result As Long) As Boolean
-        Try
-            ' Decimal is tried first, so "10" gives 10. "10h" and "0x10" both give 16, and "7FFh"
-            ' gives 2047.
-            If IsNumeric(text) Then
-                result = Convert.ToInt64(text)
-                Return True
-            ElseIf (text.ToUpper.IndexOf("0X") >= 0) Then
-                Dim result_str As String = text.ToUpper().Replace("0X", "").TrimStart().TrimEnd
-                result = Convert.ToInt64(result_str, 16)
-                Return True
-            ElseIf (text.ToUpper.IndexOf("H") >= 0) Then
-                Dim result_str As String = text.ToUpper().Replace("H", "").TrimStart().TrimEnd
-                result = Convert.ToInt64(result_str, 16)
-                Return True
-            ElseIf text.Equals("") Then
-                ' Empty text counts as valid, so clearing the box raises no warning. The result is
-                ' left unchanged.
-                Return True
-            Else
-                Return False
-            End If
-        Catch ex As Exception
-            Return False
-        End Try
-
-    End Function
 
     Private Sub RB_Yes_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RB_Yes.CheckedChanged
         If RB_Yes.Checked = True Then

@@ -65,6 +65,58 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Fill_DataGridView with one row per data byte of the message. The Motorola backward layout
+    ''' numbers its bits from the end of the frame, so it keeps its last dlc rows; the others keep
+    ''' their first. The bit rollouts that the start bit and bit length checks read are filled in
+    ''' each layout's reading order: MFLSB the forward grid's (7..0, 15..8, ...), MBLSB the
+    ''' backward grid's (8*dlc-1 down to 0), IBLSB the bits in ascending order.
+    ''' </summary>
+    Public Sub Fill_DataGridView_DLC(notation As Integer, dlc As Integer)
+        Fill_DataGridView(notation)
+        Dim first_row As Integer = If(notation = 4 Or notation = 5, 8 - dlc, 0)
+        For row As Integer = 7 To 0 Step -1
+            If row < first_row Or row >= first_row + dlc Then
+                byte_list.RemoveAt(row)
+                DataGridView1.Rows.RemoveAt(row)
+            End If
+        Next
+        ReDim MFLSB_Bits_Rollout(8 * dlc - 1), MBLSB_Bits_Rollout(8 * dlc - 1), IBLSB_Bits_Rollout(8 * dlc - 1)
+        For bit As Integer = 0 To 8 * dlc - 1
+            MFLSB_Bits_Rollout(bit) = (bit \ 8) * 8 + 7 - bit Mod 8
+            MBLSB_Bits_Rollout(bit) = 8 * dlc - 1 - bit
+            IBLSB_Bits_Rollout(bit) = bit
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Marks in DataGridView1 the bits of current_signal: from its LSB, bit length bits in the
+    ''' direction its notation's signals grow (toward the front of the forward grid for Motorola
+    ''' forward, upward otherwise). With no signal selected the grid is left unmarked.
+    ''' </summary>
+    Private Sub Update_DataGridBox()
+        Dim signal_bits As New ArrayList
+        If List_CAN_Signal.SelectedIndices.Count > 0 And IBLSB_Bits_Rollout IsNot Nothing Then
+            Dim rollout() As Integer = IBLSB_Bits_Rollout
+            Dim direction As Integer = 1
+            If data_notation = "MN_FLSB" Then
+                rollout = MFLSB_Bits_Rollout
+                direction = -1
+            End If
+            Dim index As Integer = Array.IndexOf(rollout, current_signal.CAN_SIGNAL_LSB)
+            For i As Integer = 1 To current_signal.CAN_SIGNAL_BITS
+                If index < 0 Or index >= rollout.Length Then Exit For
+                signal_bits.Add(rollout(index).ToString)
+                index += direction
+            Next
+        End If
+        For Each row As DataGridViewRow In DataGridView1.Rows
+            For Each cell As DataGridViewCell In row.Cells
+                cell.Style.BackColor = If(signal_bits.Contains(cell.Value.ToString), Color.LightGreen, Color.Empty)
+            Next
+        Next
+    End Sub
+
     Private Sub InputdbcToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InputdbcToolStripMenuItem.Click
         ActivateFormInitialisation(sender, e)
     End Sub

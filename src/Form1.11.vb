@@ -83,7 +83,7 @@ Partial Public Class Form1
 
 
                 '<I6> Next write in the last directory if valid
-                fileOpenDBCDirectory = dlgOpenFile.FileName.Substring(0, dlgOpenFile.FileName.LastIndexOf("\")) '<D3.9> Added
+                fileOpenDBCDirectory = dlgOpenFile.FileName.Substring(0, dlgOpenFile.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar)) '<D3.9> Added
                 ' The chosen folder is saved as the only line of FileOpendbcFN, and the next call
                 ' reads it back at 96 as the dialog start folder.
                 Srcfs = New FileStream(FileOpendbcFN, IO.FileMode.Create) ' Open file as write
@@ -105,7 +105,7 @@ Partial Public Class Form1
                     ' extension. For example, "C:\a\car.dbc" gives "car". "??" is used only when
                     ' the backslash is the first character.
                     Do While x >= 1
-                        If Mid(SigFileName, x, 1) = "\" Then Exit Do
+                        If Mid(SigFileName, x, 1) = IO.Path.DirectorySeparatorChar Then Exit Do
                         x -= 1
                     Loop
                     If x <> 1 Then
@@ -268,7 +268,7 @@ Partial Public Class Form1
         If Dir(TempDir, vbDirectory) = "" Then
             MkDir(TempDir)
         End If
-        i = srcFn.LastIndexOf("\")
+        i = srcFn.LastIndexOf(IO.Path.DirectorySeparatorChar)
 
         Dim destFn As String
         destFn = TempDir & Mid(srcFn, i + 1)
@@ -281,6 +281,14 @@ Partial Public Class Form1
         FileCopy(srcFn, destFn)
 
         dbc_file_name = destFn
+
+        ' Motorola backward numbers the bits of byte b as 8 * (7 - b) + bit, byte 0 holding 63..56
+        ' as Fill_DataGridView lays it out.
+        ReDim BitFowardToBackward(63), BitBackwardToForward(63)
+        For i = 0 To 63
+            BitFowardToBackward(i) = (7 - i \ 8) * 8 + i Mod 8
+            BitBackwardToForward(BitFowardToBackward(i)) = i
+        Next
 
         dbc_status = Kvadblib.Open(dbc_handle)
         dbc_status = Kvadblib.ReadFile(dbc_handle, dbc_file_name)
@@ -578,7 +586,7 @@ Partial Public Class Form1
         ' The list boxes below are filled from this ArrayList, one entry per kept message.
         CAN_Database = New ArrayList(msg_list)
 
-        TB_Project_Title.Text = srcFn.Substring(srcFn.LastIndexOf("\") + 1) '<D3.8>
+        TB_Project_Title.Text = srcFn.Substring(srcFn.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1) '<D3.8>
         ' For load args
         Select Case iCAN3FormatType
             ' Any other format type leaves data_notation, the label and the grid unchanged.

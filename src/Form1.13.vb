@@ -50,7 +50,38 @@ Partial Public Class Form1
         Return result
     End Function
 
-    Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter
+    ''' <summary>
+    ''' Parses decimal, "0x..." or "...h" text into result; empty text is valid and leaves it as it was.
+    ''' </summary>
+    Public Shared Function HEX_DEC_CHECK(ByVal text As String, ByRef result As Long) As Boolean
+        Try
+            ' Decimal is tried first, so "10" gives 10. "10h" and "0x10" both give 16, and "7FFh"
+            ' gives 2047.
+            If IsNumeric(text) Then
+                result = Convert.ToInt64(text)
+                Return True
+            ElseIf (text.ToUpper.IndexOf("0X") >= 0) Then
+                Dim result_str As String = text.ToUpper().Replace("0X", "").TrimStart().TrimEnd
+                result = Convert.ToInt64(result_str, 16)
+                Return True
+            ElseIf (text.ToUpper.IndexOf("H") >= 0) Then
+                Dim result_str As String = text.ToUpper().Replace("H", "").TrimStart().TrimEnd
+                result = Convert.ToInt64(result_str, 16)
+                Return True
+            ElseIf text.Equals("") Then
+                ' Empty text counts as valid, so clearing the box raises no warning. The result is
+                ' left unchanged.
+                Return True
+            Else
+                Return False
+            End If
+        Catch ex As Exception
+            Return False
+        End Try
+
+    End Function
+
+    Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter, gbTypeV.Enter
 
     End Sub
 
@@ -71,6 +102,15 @@ Partial Public Class Form1
 
     End Structure
 
+
+    ''' <summary>
+    ''' The conversion targets that loadDbcToCAN3IniDatabase takes, as CAN3Format numbers them.
+    ''' </summary>
+    Public Enum CAN_Format_type
+        signal_Intel = CAN3Format.IntelForwardlsb
+        signal_Motorola_forward = CAN3Format.MotorolaFowardlsb
+        signal_Motorola_backward = CAN3Format.MotorolaBackwardlsb
+    End Enum
 
     Structure dbc_signal_value
         Dim name As String

@@ -41,6 +41,7 @@ Partial Public Class Form1
         ' Must run first: it sets CA3WorkFolder, which every path below depends on.
         CAN3_GetWTWorkFolder()
         workDir = CA3WorkFolder + "\CAN3"
+        TempDir = IO.Path.Combine(workDir, "Temp") & IO.Path.DirectorySeparatorChar
 
         FileOpenFN = workDir + "\lastopendirectory_CAN3W_Message_Data.txt"
         FileSaveFN = workDir + "\lastsavedirectory_CAN3W_Message_Data.txt"
@@ -122,7 +123,7 @@ Partial Public Class Form1
 
             ' Keeps everything before the last backslash, without the trailing one, so the next
             ' Open dialog starts in the same folder.
-            fileOpenDirectory = openfiledialog.FileName.Substring(0, openfiledialog.FileName.LastIndexOf("\"))
+            fileOpenDirectory = openfiledialog.FileName.Substring(0, openfiledialog.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
             If Not Directory.Exists(workDir) Then
                 Directory.CreateDirectory(workDir)
             End If
@@ -150,12 +151,7 @@ Partial Public Class Form1
             byData2 = byData2 Xor CByte(255)
             s12 = CStr(Chr(byData1)) + CStr(Chr(byData2))
 
-            Dim strMsg As String
-            Dim i As Integer
-            Dim result As Integer
-            Dim objArrayMsgList As ArrayList
-
-            If s12.ToUpper.Equals("OBRETIX") Then
+            If s12.ToUpper.Equals("WT") Then
                 'no unicode char detected
                 boIniFileUnicodeFormat = False
             Else
@@ -173,8 +169,8 @@ Partial Public Class Form1
             ' Reset before each load so a flag from a previous file does not carry over.
             boFileRdOddChar = False
 
-            If s12.ToUpper.Equals("OBRETIX") Then 'Program Identifer Detected
-                data_module = Nothing
+            data_module = Nothing
+            If s12.ToUpper.Equals("WT") Then 'Program Identifer Detected
                 data_module = New New_Data_Module(openfiledialog.FileName, False)
                 If Not data_module.FileValidation Then
                     MessageBox.Show("Invalid Parameter (INI) file,", "Parameter (INI) File Validataion", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -193,59 +189,46 @@ Partial Public Class Form1
 
 
                 ElseIf data_module.Database_Ready = False Then
-                    objArrayMsgList = data_module.Get_Syntax_Error()
-                    strMsg = "Following Syntax Error Detected:" + vbCrLf
-                    ' If Database_Ready is False but the error list is empty, there is no prompt
-                    ' and the load goes ahead.
-                    If objArrayMsgList.Count > 0 Then
-                        For i = 0 To objArrayMsgList.Count - 1
-                            strMsg = strMsg & objArrayMsgList(i).ToString & vbCrLf
-                        Next
-                        strMsg = strMsg & vbCrLf & vbCrLf & "!! Continue with the error as it is? "
-                        result = MessageBox.Show(strMsg, "Syntax Error", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
-                        If result = DialogResult.No Then
-                            data_module = Nothing
-                            Exit Sub
-                        End If
-                    End If
+                    Call Syntax_Error_Prompt()
                 End If
-
-                'Populate the CAN Message List during initialisation
-                GroupBox1.Enabled = True
-
-                CAN_Database = data_module.CAN_Database
-                TB_Project_Title.Text = data_module.Project_Title
-
-                ' The index passed to Fill_DataGridView is 2, 4 or 0 for the three notations. Any
-                ' other value leaves the earlier notation, label and grid as they were.
-                If data_module.DataNotation = New_Data_Module.DATA_NOTATION.MN_FLSB Then
-                    data_notation = "MN_FLSB"
-                    data_notation_idx = 2
-                    lb_data_notation.Text = "Motorola Forward lsb"
-                    Call Fill_DataGridView(data_notation_idx)
-                ElseIf data_module.DataNotation = New_Data_Module.DATA_NOTATION.MN_BLSB Then
-                    data_notation = "MN_BLSB"
-                    data_notation_idx = 4
-                    lb_data_notation.Text = "Motorola Backward lsb"
-                    Call Fill_DataGridView(data_notation_idx)
-                ElseIf data_module.DataNotation = New_Data_Module.DATA_NOTATION.IN_FLSB Then
-                    data_notation = "IN_FLSB"
-                    data_notation_idx = 0
-                    lb_data_notation.Text = "Intel (Standard) Forward lsb"
-                    Call Fill_DataGridView(data_notation_idx)
-                End If
-
-                Call MsgListRefresh()
             Else
                 Call Open_Previous_File((openfiledialog.FileName))
             End If
+            ' A file refused on either path leaves data_module Nothing.
+            If data_module Is Nothing Then Exit Sub
+
+            'Populate the CAN Message List during initialisation
+            GroupBox1.Enabled = True
+
+            CAN_Database = data_module.CAN_Database
+            TB_Project_Title.Text = data_module.Project_Title
+
+            ' The index passed to Fill_DataGridView is 2, 4 or 0 for the three notations. Any
+            ' other value leaves the earlier notation, label and grid as they were.
+            If data_module.DataNotation = New_Data_Module.DATA_NOTATION.MN_FLSB Then
+                data_notation = "MN_FLSB"
+                data_notation_idx = 2
+                lb_data_notation.Text = "Motorola Forward lsb"
+                Call Fill_DataGridView(data_notation_idx)
+            ElseIf data_module.DataNotation = New_Data_Module.DATA_NOTATION.MN_BLSB Then
+                data_notation = "MN_BLSB"
+                data_notation_idx = 4
+                lb_data_notation.Text = "Motorola Backward lsb"
+                Call Fill_DataGridView(data_notation_idx)
+            ElseIf data_module.DataNotation = New_Data_Module.DATA_NOTATION.IN_FLSB Then
+                data_notation = "IN_FLSB"
+                data_notation_idx = 0
+                lb_data_notation.Text = "Intel (Standard) Forward lsb"
+                Call Fill_DataGridView(data_notation_idx)
+            End If
+
+            Call MsgListRefresh()
         End If
 
     End Sub 'OpenToolStripMenuItem_Click
 
     ''' <summary>
-    ''' Precondition: CAN_Database holds at least one message. Setting SelectedIndex to 0 on an
-    ''' empty list throws.
+    ''' Selects the first message, if there is one.
     ''' </summary>
     Private Sub MsgListRefresh()
 
@@ -255,8 +238,54 @@ Partial Public Class Form1
         For i = 0 To CAN_Database.Count - 1
             List_CAN_Message.Items.Add(CAN_Database.Item(i).CAN_NAME)
         Next
-        List_CAN_Message.SelectedIndex = 0
+        If CAN_Database.Count > 0 Then List_CAN_Message.SelectedIndex = 0
     End Sub 'MsgListRefresh
+
+    ''' <summary>
+    ''' Shows the syntax errors data_module found and asks whether to go on. No leaves
+    ''' data_module Nothing.
+    ''' </summary>
+    Private Sub Syntax_Error_Prompt()
+        Dim strMsg As String
+        Dim i As Integer
+        Dim result As Integer
+        Dim objArrayMsgList As ArrayList
+        objArrayMsgList = data_module.Get_Syntax_Error()
+        strMsg = "Following Syntax Error Detected:" + vbCrLf
+        ' If Database_Ready is False but the error list is empty, there is no prompt
+        ' and the load goes ahead.
+        If objArrayMsgList.Count > 0 Then
+            For i = 0 To objArrayMsgList.Count - 1
+                strMsg = strMsg & objArrayMsgList(i).ToString & vbCrLf
+            Next
+            strMsg = strMsg & vbCrLf & vbCrLf & "!! Continue with the error as it is? "
+            result = MessageBox.Show(strMsg, "Syntax Error", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
+            If result = DialogResult.No Then
+                data_module = Nothing
+                Exit Sub
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads a file of the old plain-text layout (Previous_InitializeComponent) into data_module,
+    ''' with the same validation and syntax-error prompt as the encoded layout; a refused file
+    ''' leaves data_module Nothing. A later Save asks about the old version. A file that the
+    ''' encoded reader has read already (another version) is not in that layout: its data is
+    ''' kept and so converted.
+    ''' </summary>
+    Private Sub Open_Previous_File(ByVal file_name As String)
+        Dim previous_module As New New_Data_Module(file_name, True)
+        If Not previous_module.FileValidation AndAlso data_module IsNot Nothing Then Exit Sub
+        data_module = previous_module
+        boIniFileUnicodeFormat = False
+        If Not data_module.FileValidation Then
+            MessageBox.Show("Invalid Parameter (INI) file,", "Parameter (INI) File Validataion", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            data_module = Nothing
+        ElseIf data_module.Database_Ready = False Then
+            Call Syntax_Error_Prompt()
+        End If
+    End Sub
 
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
@@ -287,7 +316,7 @@ Partial Public Class Form1
             'Now extract the path from the file name to create a temporary file to save the contents
             I = Len(current_file_name)
             While (I >= 1)
-                If Mid$(current_file_name, I, 1) = "\" Then Exit While
+                If Mid$(current_file_name, I, 1) = IO.Path.DirectorySeparatorChar Then Exit While
                 I = I - 1
             End While
 
@@ -402,7 +431,7 @@ Partial Public Class Form1
         savefiledialog.FileName = ""
         ' Prefills the dialog with the file name alone, without its folder.
         If current_file_name <> Nothing Then
-            savefiledialog.FileName = current_file_name.Split("\")(current_file_name.Split("\").Length - 1)
+            savefiledialog.FileName = current_file_name.Split(IO.Path.DirectorySeparatorChar)(current_file_name.Split(IO.Path.DirectorySeparatorChar).Length - 1)
         End If
 
         ' An empty database aborts before the dialog is shown.

@@ -182,6 +182,65 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' Redraws row index of List_CAN_Signal from signal, in the layout that
+    ''' List_CAN_Message_SelectedIndexChanged builds; the type cell takes the combo item of the
+    ''' signal's type, or stays empty.
+    ''' </summary>
+    Private Sub Update_List_CAN_Signal(ByVal index As Integer, ByVal signal As CAN_SIGNAL)
+        Dim row As ListViewItem = List_CAN_Signal.Items(index)
+        row.SubItems(1).Text = signal.CAN_SIGNAL_NAME
+        If DATA_IS_HEX.Checked Then
+            row.SubItems(2).Text = "0x" & Hex(signal.CAN_SIGNAL_LSB)
+            row.SubItems(3).Text = "0x" & Hex(signal.CAN_SIGNAL_BITS)
+            row.SubItems(4).Text = "0x" & Hex(signal.CAN_SIGNAL_STARTUP_VALUE)
+        Else
+            row.SubItems(2).Text = signal.CAN_SIGNAL_LSB.ToString
+            row.SubItems(3).Text = signal.CAN_SIGNAL_BITS.ToString
+            row.SubItems(4).Text = signal.CAN_SIGNAL_STARTUP_VALUE.ToString
+        End If
+        row.SubItems(5).Text = ""
+        For Each type_text As String In CB_Signal_Type.Items
+            If type_text.Split("-")(0).Trim = signal.CAN_SIGNAL_TYPE Then row.SubItems(5).Text = type_text
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Shows the panel of the selected type (the combo's order: V, F, B, AC, RC, CS, G, S) for
+    ''' current_signal; with no type selected the blank box covers them.
+    ''' </summary>
+    Private Sub CB_Signal_Type_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CB_Signal_Type.SelectedIndexChanged, CB_Signal_Type.TextChanged
+        Select Case CB_Signal_Type.SelectedIndex
+            Case 0 : Update_V_Display(current_signal)
+            Case 1 : Update_F_Display(current_signal)
+            Case 2 : Update_B_Display(current_signal)
+            Case 3 : Update_AC_Display(current_signal)
+            Case 4 : Update_RC_Display(current_signal)
+            Case 5 : Update_CS_Display(current_signal)
+            Case 6 : Update_G_Display(current_signal)
+            Case 7 : Update_S_Display(current_signal)
+            Case Else : gbDummyBox.BringToFront()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Empties every type panel's inputs and lists. Flag_Clear_Object keeps the panels'
+    ''' TextChanged handlers from storing the emptied texts.
+    ''' </summary>
+    Private Sub Clear_Object()
+        Flag_Clear_Object = True
+        V_ListView.Items.Clear()
+        B_ListView.Items.Clear()
+        For Each input As TextBoxBase In New TextBoxBase() {V_Abnormal_Conditional_Value, V_Abnormal_Conditional_Description,
+                V_Default_Conditional_Value_Description, V_Comment, F_Formula, F_UNIT, F_Conditional_Value, F_Conditional_Description,
+                F_Comment, B_Abnormal_Conditional_Value, B_Abnormal_Conditional_Description, B_Comment, AC_Comment, RC_Formula, RC_Unit,
+                RC_Interval, RC_Conditional_Value, RC_Conditional_Description, RC_Comment, txtCS_Method, CS_Comment, G_Description,
+                G_Comment, S_Comment}
+            input.Text = ""
+        Next
+        Flag_Clear_Object = False
+    End Sub
+
+    ''' <summary>
     ''' Column 0 has no case, so the index is never editable.
     ''' </summary>
     Private Sub List_CAN_Signal_SubItem_Clicked(ByVal sender As Object, ByVal e As ListViewEx.SubItemEventArgs) Handles List_CAN_Signal.SubItemClicked
@@ -203,6 +262,11 @@ Partial Public Class Form1
                 'Start editing Type
                 Me.List_CAN_Signal.StartEditing(CB_Signal_Type, e.Item, e.SubItem)
         End Select
+    End Sub
+
+    Private Sub Btn_Edit_Signal_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn_Edit_Signal.Click
+        If List_CAN_Signal.SelectedIndices.Count = 0 Then Exit Sub
+        List_CAN_Signal_SubItem_Clicked(sender, New ListViewEx.SubItemEventArgs(List_CAN_Signal.Items(current_signal_list_index), 1))
     End Sub
 
 

@@ -56,12 +56,63 @@ ReShowDialog:
 Exit_Loop:
     End Sub
 
+    ''' <summary>
+    ''' Adds a message made in CAN_ID_Configure, refusing an ID that the database holds already,
+    ''' and selects it.
+    ''' </summary>
+    Private Sub BTN_ADD_CAN_MSG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_ADD_CAN_MSG.Click
+        Dim Temp_ID_Config As New CAN_ID_Configure
+        Temp_ID_Config.IDisHex = ID_IS_HEX.Checked
+        Temp_ID_Config.DataisHex = DATA_IS_HEX.Checked
+        Temp_ID_Config.temp_message.Initialize()
+
+        ' With -1 Check_Multiple_CAN_ID compares the new message with every message.
+        Dim selected_can_index As Integer = current_can_index
+        current_can_index = -1
+        While Temp_ID_Config.ShowDialog = Windows.Forms.DialogResult.OK
+            If Check_Multiple_CAN_ID(Temp_ID_Config.temp_message) = False Then
+                CAN_Database.Add(Temp_ID_Config.temp_message)
+                List_CAN_Message.Items.Add(Temp_ID_Config.temp_message.CAN_NAME)
+                List_CAN_Message.SelectedIndex = List_CAN_Message.Items.Count - 1
+                Exit Sub
+            End If
+            If MessageBox.Show("CAN Message ID of " & Temp_ID_Config.temp_message.CAN_ID.ToString & "(0x" & Hex(Temp_ID_Config.temp_message.CAN_ID) & ") has been existing in the database, Do you wish to modify the CAN ID ? or otherwise the message would not be added.", "Existing CAN Message ID found", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
+                Exit While
+            End If
+        End While
+        current_can_index = selected_can_index
+    End Sub
+
+    Private Sub BTN_Browse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Browse.Click
+        If current_can_index < 0 Then Exit Sub
+        Dim browse As New Browse_CAN_Message
+        browse.CAN_Message = CAN_Database(current_can_index)
+        browse.ID_IS_HEX.Checked = ID_IS_HEX.Checked
+        browse.DATA_IS_HEX.Checked = DATA_IS_HEX.Checked
+        browse.ShowDialog()
+    End Sub
+
+    Private Sub ID_IS_HEX_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ID_IS_HEX.CheckedChanged
+        Display_CAN_Message_Info(current_can_index)
+    End Sub
+
+    ''' <summary>
+    ''' Redraws the signal rows, then the open type panel through the signal selection.
+    ''' </summary>
+    Private Sub DATA_IS_HEX_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DATA_IS_HEX.CheckedChanged
+        If current_can_index < 0 Then Exit Sub
+        For i As Integer = 0 To List_CAN_Signal.Items.Count - 1
+            Update_List_CAN_Signal(i, CAN_Database(current_can_index).CAN_SIGNALS(i))
+        Next
+        List_CAN_Signal_SelectedIndexChanged(sender, e)
+    End Sub
+
 #End Region
 
 
 #Region "Insert signal"
 
-    Private Sub BTN_Next_Signal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_Next_Signal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_DOWN.Click
 
         If List_CAN_Signal.SelectedIndices.Count > 0 Then
             ' On the last row the selection stays where it is.
@@ -113,7 +164,7 @@ Exit_Loop:
 
     End Sub
 
-    Private Sub BTN_Previous_Signal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_Previous_Signal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_UP.Click
         If List_CAN_Signal.SelectedIndices.Count > 0 Then
             ' On the first row the selection stays where it is.
             If List_CAN_Signal.SelectedIndices(0) > 0 Then
@@ -150,8 +201,8 @@ Exit_Loop:
                 Dim ValueIdx As Integer = Array.IndexOf(temp_signal.CAN_SIGNAL_VALUE, Convert.ToInt64(I))
                 If ValueIdx >= 0 Then
                     Dim SignalDefinition As String = temp_signal.CAN_SIGNAL_VALUE_DESCRIPTION(ValueIdx)
-                    ' The "Undefined Value" placeholder is shown as an empty cell.
-                    If temp_signal.CAN_SIGNAL_VALUE_DESCRIPTION(ValueIdx).Equals("Undefined Value") = True Then
+                    ' The "undefined value" placeholder is shown as an empty cell.
+                    If temp_signal.CAN_SIGNAL_VALUE_DESCRIPTION(ValueIdx).Equals("undefined value") = True Then
                         SignalValue(2) = ""
                     Else
                         SignalValue(2) = temp_signal.CAN_SIGNAL_VALUE_DESCRIPTION(ValueIdx)

@@ -333,6 +333,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RC_Interval_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RC_Interval.TextChanged
+        If Flag_Clear_Object Then Exit Sub
         RC_Interval.BackColor = Color.FromArgb(224, 224, 224)
         Dim temp_value As Long
         If HEX_DEC_CHECK(RC_Interval.Text, temp_value) Then

@@ -5,6 +5,15 @@ Partial Public Class Form1
         Me.Close()
     End Sub
 
+    Private Sub LicenseAgreementToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LicenseAgreementToolStripMenuItem.Click
+        Dim license_dialog As New License_Agreement_Dialog
+        license_dialog.ShowDialog()
+    End Sub
+
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
+        MessageBox.Show(My.Application.Info.Title & vbNewLine & "Version " & My.Application.Info.Version.ToString, "About", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
         Dim msgBoxReturnVal As System.Windows.Forms.DialogResult
         Dim MyOpenFileDialog As New System.Windows.Forms.SaveFileDialog

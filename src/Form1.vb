@@ -54,7 +54,7 @@ Partial Public Class Form1
     Public CAN_Database As ArrayList
     Public current_file_name As String
     Public project_title As String
-    Public data_notation As String
+    Public data_notation As String = ""
     Public data_notation_idx As Integer
     Public DefaultValueBitLen As Integer
     ''' <summary>
@@ -109,7 +109,7 @@ Partial Public Class Form1
     Private BitBackwardToForward() As Integer
     Private BitFowardToBackward() As Integer
 
-    Private byte_list As ArrayList
+    Private byte_list As New ArrayList
     ''' <summary>
     ''' Code page 936 is the Windows Simplified Chinese (GB2312/GBK) code page, so
     ''' System.Text.Encoding.GetEncoding(936) gives that encoding rather than UTF-8 or the system

@@ -44,6 +44,7 @@ Public Class Initialisation_Form
         lblpbDescription.Visible = True
         lblpbDescription.Text = "... Scanning DBC Data"
 
+        PrepareForGetDBCFile()
         sDBCFN = Form1.GetDBCFile(iDBCType, lblpbDescription)
 
         lblpbDescription.Visible = False
@@ -98,7 +99,13 @@ Public Class Initialisation_Form
     End Sub
 
 
+    ''' <summary>
+    ''' New tables for an import: 200 message IDs and cycle times (GetDBCFile's limit), and as
+    ''' many CM_ SG_ and VAL_ lines as DBC_vExtractIntervalTime reads BA_ lines.
+    ''' </summary>
     Public Sub PrepareForGetDBCFile()
+        ReDim Form1.Form1_abDBCCycleTimeID(200), Form1.Form1_abDBCCycleTimeStr(200)
+        ReDim Form1.Form1_abCM_SG_(2000), Form1.Form1_abVAL_(2000)
     End Sub
 
     Private Sub Initialisation_Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -121,7 +128,7 @@ Public Class Initialisation_Form
 
         iLen = Len(srcFN)
         For iPos1 = iLen To 1 Step -1
-            If Mid(srcFN, iPos1, 1) = "\" Then
+            If Mid(srcFN, iPos1, 1) = IO.Path.DirectorySeparatorChar Then
                 Exit For
             End If
         Next iPos1
@@ -153,7 +160,6 @@ Public Class Initialisation_Form
             Exit Sub
         End If
 
-        optValBitLen4.Checked = True
         lblpbDescription.Visible = True
 
         lblpbDescription.Text = "... Building CAN3 Data"

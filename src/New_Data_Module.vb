@@ -12,6 +12,12 @@ Public Class New_Data_Module
     ''' nothing.
     ''' </summary>
     Public DataNotation As Integer = 2
+
+    Public Enum DATA_NOTATION
+        IN_FLSB = 0
+        MN_FLSB = 2
+        MN_BLSB = 4
+    End Enum
     Public FileValidation As Boolean
     Public VersionValidation As Boolean
     Public Database_Ready As Boolean
@@ -331,7 +337,7 @@ Public Class New_Data_Module
                         Dim i As Integer
                         For i = 0 To signal.CAN_SIGNAL_VALUE.Length - 1
                             signal.CAN_SIGNAL_VALUE(i) = i
-                            signal.CAN_SIGNAL_VALUE_DESCRIPTION(i) = "Undefined Value"
+                            signal.CAN_SIGNAL_VALUE_DESCRIPTION(i) = "undefined value"
                         Next
 
                         For i = 6 To buffer.Length - 1
@@ -384,7 +390,7 @@ Public Class New_Data_Module
                         ' description; otherwise it takes the DEFAULT text, if one was given.
                         For i = 0 To signal.CAN_SIGNAL_VALUE.Length - 1
 
-                            If (signal.CAN_SIGNAL_VALUE_DESCRIPTION(i).Equals("Undefined Value")) Then
+                            If (signal.CAN_SIGNAL_VALUE_DESCRIPTION(i).Equals("undefined value")) Then
                                 If (signal.CAN_SIGNAL_VALUE(i) = signal.CAN_FORMULA_DEFAULT_VALUE) Then
                                     signal.CAN_SIGNAL_VALUE_DESCRIPTION(i) = signal.CAN_FORMULA_DEFAULT_DESCRIPTION
                                 ElseIf (Not (signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION.Equals(""))) Then

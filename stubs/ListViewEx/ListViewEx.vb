@@ -1,0 +1,130 @@
+' Stand-in for the ListViewEx control (a ListView with in-place sub-item editing), which no
+' package registry serves. Only what CAN3 Writer uses: a cell click event, and an editor control
+' laid over a cell that ends on Enter, Esc or leaving it.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace ListViewEx
+
+    Public Class SubItemEventArgs
+        Inherits EventArgs
+        Public ReadOnly Item As ListViewItem
+        Public ReadOnly SubItem As Integer
+
+        Public Sub New(ByVal item As ListViewItem, ByVal subItem As Integer)
+            Me.Item = item
+            Me.SubItem = subItem
+        End Sub
+    End Class
+
+    Public Class SubItemEndEditingEventArgs
+        Inherits SubItemEventArgs
+        Public Property DisplayText As String
+        Public Property Cancel As Boolean
+
+        Public Sub New(ByVal item As ListViewItem, ByVal subItem As Integer, ByVal displayText As String, ByVal cancel As Boolean)
+            MyBase.New(item, subItem)
+            Me.DisplayText = displayText
+            Me.Cancel = cancel
+        End Sub
+    End Class
+
+    Public Class ListViewEx
+        Inherits ListView
+
+        ''' <summary>True: a double-click on a cell raises SubItemClicked; False: a single click.</summary>
+        Public Property DoubleClickActivation As Boolean
+
+        Public Event SubItemClicked(ByVal sender As Object, ByVal e As SubItemEventArgs)
+        Public Event SubItemEndEditing(ByVal sender As Object, ByVal e As SubItemEndEditingEventArgs)
+
+        Private editor As Control
+        Private editItem As ListViewItem
+        Private editSubItem As Integer
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If Not DoubleClickActivation Then RaiseClicked(e.Location)
+        End Sub
+
+        Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            If DoubleClickActivation Then RaiseClicked(e.Location)
+        End Sub
+
+        Private Sub RaiseClicked(ByVal location As Point)
+            Dim item As ListViewItem = GetItemAt(location.X, location.Y)
+            If item Is Nothing Then Exit Sub
+            Dim left As Integer = item.Bounds.Left
+            For col As Integer = 0 To Columns.Count - 1
+                left += Columns(col).Width
+                If location.X < left Then
+                    RaiseEvent SubItemClicked(Me, New SubItemEventArgs(item, col))
+                    Exit Sub
+                End If
+            Next
+        End Sub
+
+        Public Sub StartEditingList(ByVal c As Control, ByVal item As ListViewItem, ByVal subItem As Integer)
+            EnsureVisible(item.Index)
+            StartEditing(c, item, subItem)
+        End Sub
+
+        ''' <summary>
+        ''' Lays c over the cell with the cell's text. An editor still shown from an earlier edit is
+        ''' put away without an end event: the caller has ended that edit itself.
+        ''' </summary>
+        Public Sub StartEditing(ByVal c As Control, ByVal item As ListViewItem, ByVal subItem As Integer)
+            Dim previous As Control = editor
+            Detach()
+            If previous IsNot Nothing AndAlso previous IsNot c Then previous.Visible = False
+            Dim left As Integer = item.Bounds.Left
+            For col As Integer = 0 To subItem - 1
+                left += Columns(col).Width
+            Next
+            Dim cell As New Rectangle(left, item.Bounds.Top, Columns(subItem).Width, item.Bounds.Height)
+            c.Bounds = New Rectangle(c.Parent.PointToClient(PointToScreen(cell.Location)), New Size(cell.Width, Math.Max(cell.Height, c.Height)))
+            c.Text = item.SubItems(subItem).Text
+            editor = c
+            editItem = item
+            editSubItem = subItem
+            c.Visible = True
+            c.BringToFront()
+            c.Focus()
+            AddHandler c.KeyDown, AddressOf Editor_KeyDown
+            AddHandler c.Leave, AddressOf Editor_Leave
+        End Sub
+
+        Private Sub Detach()
+            If editor Is Nothing Then Exit Sub
+            RemoveHandler editor.KeyDown, AddressOf Editor_KeyDown
+            RemoveHandler editor.Leave, AddressOf Editor_Leave
+            editor = Nothing
+        End Sub
+
+        Private Sub Editor_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If sender IsNot editor Then Exit Sub
+            If e.KeyCode = Keys.Enter Then
+                EndEditing(editor.Text)
+            ElseIf e.KeyCode = Keys.Escape Then
+                EndEditing(editItem.SubItems(editSubItem).Text)
+            End If
+        End Sub
+
+        Private Sub Editor_Leave(ByVal sender As Object, ByVal e As EventArgs)
+            If sender Is editor Then EndEditing(editor.Text)
+        End Sub
+
+        ''' <summary>Raises SubItemEndEditing, then writes its DisplayText into the cell and hides the editor.</summary>
+        Private Sub EndEditing(ByVal text As String)
+            Dim c As Control = editor
+            Detach()
+            Dim e As New SubItemEndEditingEventArgs(editItem, editSubItem, text, False)
+            RaiseEvent SubItemEndEditing(Me, e)
+            If Not e.Cancel Then editItem.SubItems(editSubItem).Text = e.DisplayText
+            If editor Is Nothing Then c.Visible = False
+        End Sub
+
+    End Class
+
+End Namespace
