@@ -1,0 +1,58 @@
+Imports System.Collections.Generic
+
+''' <summary>
+''' Answers the program's modal dialogs as a user would, in the order given: each step acts on
+''' the next dialog that opens (a message box, a file dialog or one of the program's forms) and
+''' the title of every dialog answered is kept in Seen.
+''' </summary>
+Public Module Dialogs
+    Private ReadOnly steps As New Queue(Of Action(Of Form))
+    Private ReadOnly answered As New List(Of Form)
+    Private WithEvents poll As New Timer With {.Interval = 50}
+    Public ReadOnly Seen As New List(Of String)
+
+    Public Sub Answer(ParamArray actions() As Action(Of Form))
+        steps.Clear()
+        Seen.Clear()
+        For Each a In actions
+            steps.Enqueue(a)
+        Next
+        poll.Start()
+    End Sub
+
+    ''' <summary>Clicks the button whose name or text (without "&amp;") starts with text.</summary>
+    Public Function Click(text As String) As Action(Of Form)
+        Return Sub(f) FindButton(f, text).PerformClick()
+    End Function
+
+    ''' <summary>Types path as the file name of a file dialog and confirms it.</summary>
+    Public Function PickFile(path As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim name As ComboBox = All(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType Is GetType(ComboBox))
+                   name.Text = path
+                   FindButton(f, If(FindButton(f, "Save") Is Nothing, "Open", "Save")).PerformClick()
+               End Sub
+    End Function
+
+    Public Function FindButton(f As Control, text As String) As Button
+        Return All(f).OfType(Of Button).FirstOrDefault(Function(b) b.Name = text OrElse b.Text.Replace("&", "").StartsWith(text))
+    End Function
+
+    Public Iterator Function All(c As Control) As IEnumerable(Of Control)
+        For Each child As Control In c.Controls
+            Yield child
+            For Each grandchild In All(child)
+                Yield grandchild
+            Next
+        Next
+    End Function
+
+    Private Sub poll_Tick(sender As Object, e As EventArgs) Handles poll.Tick
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not answered.Contains(f))
+        If dialog Is Nothing OrElse steps.Count = 0 Then Exit Sub
+        answered.Add(dialog)
+        Seen.Add(dialog.Text)
+        steps.Dequeue()(dialog)
+        answered.Remove(dialog)
+    End Sub
+End Module
