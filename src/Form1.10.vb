@@ -115,6 +115,7 @@ Partial Public Class Form1
                 cell.Style.BackColor = If(signal_bits.Contains(cell.Value.ToString), Color.LightGreen, Color.Empty)
             Next
         Next
+        DataGridView1.Refresh()
     End Sub
 
     Private Sub InputdbcToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InputdbcToolStripMenuItem.Click

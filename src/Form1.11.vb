@@ -265,7 +265,7 @@ Partial Public Class Form1
         msg_comment = ""
         Form1_sNoCycleTimeID = ""
         ' TempDir must end with a backslash, because the file name is appended to it directly.
-        If Dir(TempDir, vbDirectory) = "" Then
+        If Not IO.Directory.Exists(TempDir) Then
             MkDir(TempDir)
         End If
         i = srcFn.LastIndexOf(IO.Path.DirectorySeparatorChar)

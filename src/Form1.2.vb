@@ -84,7 +84,9 @@ Partial Public Class Form1
             EncriptionDebug = True
         End If
 
-        ' Shows the main form before the modal start-up dialog so it stays behind it.
+        ' Shows the main form before the modal start-up dialog so it stays behind it. Mono counts
+        ' the form as visible already while it loads, so it is hidden first to be shown at once.
+        Me.Visible = False
         Me.Visible = True
         ' Message and signal editing stay disabled until a file has been opened.
         GroupBox1.Enabled = False
@@ -349,7 +351,7 @@ Partial Public Class Form1
                 ' touched only once that file has content.
                 FileOpen(1, TEMPfileFullName, OpenMode.Binary, OpenAccess.Write, OpenShare.LockWrite, 1)
 
-                If Dir(TempDir, vbDirectory) = "" Then
+                If Not IO.Directory.Exists(TempDir) Then
                     MkDir(TempDir)
                 End If
 
@@ -452,7 +454,7 @@ Partial Public Class Form1
 
             Dim bytArray(0 To 2) As Byte
             Dim s11 As String
-            If Dir(TempDir, vbDirectory) = "" Then
+            If Not IO.Directory.Exists(TempDir) Then
                 MkDir(TempDir)
             End If
 

@@ -3,7 +3,7 @@ Imports System.Collections.Generic
 ''' <summary>
 ''' Answers the program's modal dialogs as a user would, in the order given: each step acts on
 ''' the next dialog that opens (a message box, a file dialog or one of the program's forms) and
-''' the title of every dialog answered is kept in Seen.
+''' the title of every dialog answered is kept in Seen, until the program starts anew.
 ''' </summary>
 Public Module Dialogs
     Private ReadOnly steps As New Queue(Of Action(Of Form))
@@ -13,7 +13,6 @@ Public Module Dialogs
 
     Public Sub Answer(ParamArray actions() As Action(Of Form))
         steps.Clear()
-        Seen.Clear()
         For Each a In actions
             steps.Enqueue(a)
         Next
@@ -47,12 +46,29 @@ Public Module Dialogs
         Next
     End Function
 
+    Private waited As Integer
+
+    ''' <summary>
+    ''' A dialog that no step answers is cancelled after two seconds and kept in Seen as
+    ''' "unanswered: title", so that a test fails instead of waiting for ever.
+    ''' </summary>
     Private Sub poll_Tick(sender As Object, e As EventArgs) Handles poll.Tick
         Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not answered.Contains(f))
-        If dialog Is Nothing OrElse steps.Count = 0 Then Exit Sub
+        If dialog Is Nothing Then Exit Sub
         answered.Add(dialog)
-        Seen.Add(dialog.Text)
-        steps.Dequeue()(dialog)
+        If steps.Count > 0 Then
+            Seen.Add(dialog.Text)
+            steps.Dequeue()(dialog)
+            waited = 0
+        Else
+            waited += 1
+            If waited > 40 Then
+                Seen.Add("unanswered: " & dialog.Text)
+                Dim close As Button = If(FindButton(dialog, "Cancel"), If(FindButton(dialog, "No"), FindButton(dialog, "OK")))
+                If close Is Nothing Then dialog.Close() Else close.PerformClick()
+                waited = 0
+            End If
+        End If
         answered.Remove(dialog)
     End Sub
 End Module
