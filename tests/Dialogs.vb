@@ -55,20 +55,26 @@ Public Module Dialogs
     Private Sub poll_Tick(sender As Object, e As EventArgs) Handles poll.Tick
         Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not answered.Contains(f))
         If dialog Is Nothing Then Exit Sub
-        answered.Add(dialog)
+        Dim act As Action(Of Form) = Nothing
         If steps.Count > 0 Then
             Seen.Add(dialog.Text)
-            steps.Dequeue()(dialog)
-            waited = 0
+            act = steps.Dequeue()
         Else
             waited += 1
-            If waited > 40 Then
-                Seen.Add("unanswered: " & dialog.Text)
-                Dim close As Button = If(FindButton(dialog, "Cancel"), If(FindButton(dialog, "No"), FindButton(dialog, "OK")))
-                If close Is Nothing Then dialog.Close() Else close.PerformClick()
-                waited = 0
-            End If
+            If waited <= 40 Then Exit Sub
+            Seen.Add("unanswered: " & dialog.Text)
+            act = Sub(f)
+                      Dim close As Button = If(FindButton(f, "Cancel"), If(FindButton(f, "No"), FindButton(f, "OK")))
+                      If close Is Nothing Then f.Close() Else close.PerformClick()
+                  End Sub
         End If
-        answered.Remove(dialog)
+        waited = 0
+        ' The step runs from the dialog's message loop, not from this tick, so that the timer goes
+        ' on answering the dialogs that the step opens.
+        answered.Add(dialog)
+        dialog.BeginInvoke(Sub()
+                               act(dialog)
+                               answered.Remove(dialog)
+                           End Sub)
     End Sub
 End Module

@@ -1,0 +1,64 @@
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class DbcTests
+
+    ''' <summary>The demo DBC of ../shared/samples; encoding "1" is Intel (@1), "0" Motorola (@0).</summary>
+    Private Shared Function WriteDbc(encoding As String, Optional doors_encoding As String = Nothing) As String
+        Return Program.WriteFile("demo.dbc", "VERSION """"", "", "BU_: ECU1 ECU2", "",
+            "BO_ 256 Engine: 8 ECU1",
+            " SG_ Gear : 0|2@" & encoding & "+ (1,0) [0|3] """" ECU2",
+            " SG_ Speed : 8|16@" & encoding & "+ (0.1,0) [0|6553.5] ""km/h"" ECU2", "",
+            "BO_ 512 Body: 2 ECU2",
+            " SG_ Doors : 0|4@" & If(doors_encoding, encoding) & "+ (1,0) [0|15] """" ECU1", "",
+            "CM_ SG_ 256 Speed ""Vehicle speed"";",
+            "BA_DEF_ BO_ ""GenMsgCycleTime"" INT 0 65535;",
+            "BA_ ""GenMsgCycleTime"" BO_ 256 20;",
+            "VAL_ 256 Gear 0 ""Park"" 1 ""Drive"" 2 ""Reverse"" ;")
+    End Function
+
+    ''' <summary>Import dbc in the start-up dialog, then Convert with the given option checked.</summary>
+    Private Shared Function Import(dbc As String, target As String) As CAN3_Writer.Form1
+        Return Program.Start(Dialogs.Click("BtnInportDBC"), Dialogs.PickFile(dbc),
+                             Sub(init)
+                                 CType(Dialogs.All(init).First(Function(c) c.Name = target), RadioButton).Checked = True
+                                 Dialogs.Click("btnConvertToCAN3Format")(init)
+                             End Sub,
+                             Dialogs.Click("OK"))
+    End Function
+
+    <Test>
+    Public Sub Import_IntelDbc_ConvertsMessagesAndSignals()
+        Dim form = Import(WriteDbc("1"), "optConvertToIntelForLSB")
+        Assert.AreEqual("Warning", Dialogs.Seen.Last(), "the note on Body's missing cycle time")
+        Assert.AreEqual("Intel Standard (Forward lsb)", form.lb_data_notation.Text)
+        Assert.AreEqual({"Engine", "Body"}, form.List_CAN_Message.Items.Cast(Of String).ToArray())
+        Dim engine = form.CAN_Database(0), body = form.CAN_Database(1)
+        Assert.AreEqual({256, 8, 20}, {engine.CAN_ID, engine.CAN_DLC, engine.CAN_INTERVAL})
+        Assert.AreEqual({512, 2, 100}, {body.CAN_ID, body.CAN_DLC, body.CAN_INTERVAL})
+        Dim gear = Program.Signal(form, 0, 0), speed = Program.Signal(form, 0, 1)
+        Assert.AreEqual({"Gear", "V", "0", "2"}, {gear.CAN_SIGNAL_NAME, gear.CAN_SIGNAL_TYPE, gear.CAN_SIGNAL_LSB.ToString, gear.CAN_SIGNAL_BITS.ToString})
+        Assert.AreEqual({"Park", "Drive", "Reverse"}, gear.CAN_SIGNAL_VALUE_DESCRIPTION.Cast(Of String).Select(Function(d) d.Trim(""""c)).ToArray())
+        Assert.AreEqual({"Speed", "F", "(D)*0.1", "km/h", "Vehicle speed", "8"},
+                        {speed.CAN_SIGNAL_NAME, speed.CAN_SIGNAL_TYPE, speed.CAN_SIGNAL_Formula, speed.CAN_SIGNAL_UNIT, speed.Signal_Comment, speed.CAN_SIGNAL_LSB.ToString})
+        Assert.AreEqual("V", Program.Signal(form, 1, 0).CAN_SIGNAL_TYPE)
+    End Sub
+
+    <Test>
+    Public Sub Import_MotorolaDbc_TakesTheLsbInForwardOrBackwardNumbering()
+        Dim dbc = WriteDbc("0")
+        Dim form = Import(dbc, "optConvertToMotorolaForLSB")
+        Assert.AreEqual("Motorola Forward lsb", form.lb_data_notation.Text)
+        ' Gear's MSB is bit 0, so its LSB is bit 7 of the next byte; Speed's MSB is bit 8.
+        Assert.AreEqual({15, 25}, {Program.Signal(form, 0, 0).CAN_SIGNAL_LSB, Program.Signal(form, 0, 1).CAN_SIGNAL_LSB})
+        form = Import(dbc, "optConvertToMotorolaBkwardLSB")
+        Assert.AreEqual("Motorola Backward lsb", form.lb_data_notation.Text)
+        Assert.AreEqual({55, 33}, {Program.Signal(form, 0, 0).CAN_SIGNAL_LSB, Program.Signal(form, 0, 1).CAN_SIGNAL_LSB})
+    End Sub
+
+    <Test>
+    Public Sub Import_MixedDbc_IsRefused()
+        Dim form = Program.Start(Dialogs.Click("BtnInportDBC"), Dialogs.PickFile(WriteDbc("1", "0")), Dialogs.Click("OK"), Dialogs.Click("Cancel_Button"))
+        Assert.AreEqual("Warning", Dialogs.Seen(2))
+        Assert.AreEqual(0, form.List_CAN_Message.Items.Count)
+    End Sub
+
+End Class
