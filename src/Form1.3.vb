@@ -101,6 +101,8 @@ Partial Public Class Form1
         ' The sorter is cleared so the rows added on the next message load keep database order
         ' instead of being sorted as they are inserted.
         List_CAN_Signal.ListViewItemSorter = Nothing
+        ' The selected row has moved: the current signal is taken from it again.
+        List_CAN_Signal_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub List_CAN_Signal_SelectedIndexChanged(sender As Object, e As EventArgs) Handles List_CAN_Signal.SelectedIndexChanged

@@ -64,6 +64,19 @@ Public Module Program
         "@MsgType:Event, Msg ID:0x200, MsgName:Body, DLC:2, Extension:S, Interval:50, Repeat:3",
         "0x200,Body,Doors,0,4,0,B,b0:Driver,b1:Passenger"}
 
+    ''' <summary>A key pressed in control: its KeyDown event, as the keyboard raises it.</summary>
+    Public Sub Press(control As Control, key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {New KeyEventArgs(key)})
+    End Sub
+
+    ''' <summary>A click (DoubleClickActivation False) or double-click on a cell of list.</summary>
+    Public Sub ClickCell(list As ListViewEx.ListViewEx, row As Integer, column As Integer)
+        Dim x = list.Items(row).Bounds.Left + list.Columns.Cast(Of ColumnHeader).Take(column).Sum(Function(c) c.Width) + 3
+        Dim e As New MouseEventArgs(MouseButtons.Left, If(list.DoubleClickActivation, 2, 1), x, list.Items(row).Bounds.Top + 2, 0)
+        Dim method = If(list.DoubleClickActivation, "OnMouseDoubleClick", "OnMouseUp")
+        GetType(ListView).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {e})
+    End Sub
+
     Public Function Signal(form As CAN3_Writer.Form1, message As Integer, index As Integer) As CAN3_Writer.New_Data_Module.CAN_SIGNAL
         Return form.CAN_Database(message).CAN_SIGNALS(index)
     End Function

@@ -41,6 +41,9 @@ Namespace ListViewEx
         Private editor As Control
         Private editItem As ListViewItem
         Private editSubItem As Integer
+        Private editSession As Object
+        Private editKeyDown As KeyEventHandler
+        Private editLeave As EventHandler
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             MyBase.OnMouseUp(e)
@@ -91,28 +94,31 @@ Namespace ListViewEx
             c.Visible = True
             c.BringToFront()
             c.Focus()
-            AddHandler c.KeyDown, AddressOf Editor_KeyDown
-            AddHandler c.Leave, AddressOf Editor_Leave
+            ' The handlers belong to this edit: a key that a caller's own handler has already moved
+            ' on to a new edit (of the same control, too) does not end that one.
+            Dim session As New Object
+            editSession = session
+            editKeyDown = Sub(sender As Object, e As KeyEventArgs)
+                              If session IsNot editSession Then Exit Sub
+                              If e.KeyCode = Keys.Enter Then
+                                  EndEditing(editor.Text)
+                              ElseIf e.KeyCode = Keys.Escape Then
+                                  EndEditing(editItem.SubItems(editSubItem).Text)
+                              End If
+                          End Sub
+            editLeave = Sub(sender As Object, e As EventArgs)
+                            If session Is editSession Then EndEditing(editor.Text)
+                        End Sub
+            AddHandler c.KeyDown, editKeyDown
+            AddHandler c.Leave, editLeave
         End Sub
 
         Private Sub Detach()
             If editor Is Nothing Then Exit Sub
-            RemoveHandler editor.KeyDown, AddressOf Editor_KeyDown
-            RemoveHandler editor.Leave, AddressOf Editor_Leave
+            RemoveHandler editor.KeyDown, editKeyDown
+            RemoveHandler editor.Leave, editLeave
             editor = Nothing
-        End Sub
-
-        Private Sub Editor_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
-            If sender IsNot editor Then Exit Sub
-            If e.KeyCode = Keys.Enter Then
-                EndEditing(editor.Text)
-            ElseIf e.KeyCode = Keys.Escape Then
-                EndEditing(editItem.SubItems(editSubItem).Text)
-            End If
-        End Sub
-
-        Private Sub Editor_Leave(ByVal sender As Object, ByVal e As EventArgs)
-            If sender Is editor Then EndEditing(editor.Text)
+            editSession = Nothing
         End Sub
 
         ''' <summary>Raises SubItemEndEditing, then writes its DisplayText into the cell and hides the editor.</summary>
