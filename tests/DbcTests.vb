@@ -15,11 +15,13 @@ Public Class DbcTests
             "VAL_ 256 Gear 0 ""Park"" 1 ""Drive"" 2 ""Reverse"" ;")
     End Function
 
-    ''' <summary>Import dbc in the start-up dialog, then Convert with the given option checked.</summary>
-    Private Shared Function Import(dbc As String, target As String) As CAN3_Writer.Form1
+    ''' <summary>Import dbc in the start-up dialog, then Convert with the given options checked.</summary>
+    Private Shared Function Import(dbc As String, ParamArray options() As String) As CAN3_Writer.Form1
         Return Program.Start(Dialogs.Click("BtnInportDBC"), Dialogs.PickFile(dbc),
                              Sub(init)
-                                 CType(Dialogs.All(init).First(Function(c) c.Name = target), RadioButton).Checked = True
+                                 For Each name In options
+                                     CType(Dialogs.All(init).First(Function(c) c.Name = name), RadioButton).Checked = True
+                                 Next
                                  Dialogs.Click("btnConvertToCAN3Format")(init)
                              End Sub,
                              Dialogs.Click("OK"))
@@ -27,7 +29,8 @@ Public Class DbcTests
 
     <Test>
     Public Sub Import_IntelDbc_ConvertsMessagesAndSignals()
-        Dim form = Import(WriteDbc("1"), "optConvertToIntelForLSB")
+        ' Signals of up to 2 bits become values (V).
+        Dim form = Import(WriteDbc("1"), "optConvertToIntelForLSB", "optValBitLen2")
         Assert.AreEqual("Warning", Dialogs.Seen.Last(), "the note on Body's missing cycle time")
         Assert.AreEqual("Intel Standard (Forward lsb)", form.lb_data_notation.Text)
         Assert.AreEqual({"Engine", "Body"}, form.List_CAN_Message.Items.Cast(Of String).ToArray())
@@ -39,13 +42,14 @@ Public Class DbcTests
         Assert.AreEqual({"Park", "Drive", "Reverse"}, gear.CAN_SIGNAL_VALUE_DESCRIPTION.Cast(Of String).Select(Function(d) d.Trim(""""c)).ToArray())
         Assert.AreEqual({"Speed", "F", "(D)*0.1", "km/h", "Vehicle speed", "8"},
                         {speed.CAN_SIGNAL_NAME, speed.CAN_SIGNAL_TYPE, speed.CAN_SIGNAL_Formula, speed.CAN_SIGNAL_UNIT, speed.Signal_Comment, speed.CAN_SIGNAL_LSB.ToString})
-        Assert.AreEqual("V", Program.Signal(form, 1, 0).CAN_SIGNAL_TYPE)
+        Assert.AreEqual({"G", "(D)"}, {Program.Signal(form, 1, 0).CAN_SIGNAL_TYPE, Program.Signal(form, 1, 0).CAN_SIGNAL_Formula}, "Doors has 4 bits")
     End Sub
 
     <Test>
     Public Sub Import_MotorolaDbc_TakesTheLsbInForwardOrBackwardNumbering()
         Dim dbc = WriteDbc("0")
         Dim form = Import(dbc, "optConvertToMotorolaForLSB")
+        Assert.AreEqual("V", Program.Signal(form, 1, 0).CAN_SIGNAL_TYPE, "Doors has 4 bits, the default")
         Assert.AreEqual("Motorola Forward lsb", form.lb_data_notation.Text)
         ' Gear's MSB is bit 0, so its LSB is bit 7 of the next byte; Speed's MSB is bit 8.
         Assert.AreEqual({15, 25}, {Program.Signal(form, 0, 0).CAN_SIGNAL_LSB, Program.Signal(form, 0, 1).CAN_SIGNAL_LSB})
