@@ -264,7 +264,7 @@ Partial Public Class Form1
         signal_comment = ""
         msg_comment = ""
         Form1_sNoCycleTimeID = ""
-        ' TempDir must end with a backslash, because the file name is appended to it directly.
+        ' TempDir must end with a separator, because the file name is appended to it directly.
         If Not IO.Directory.Exists(TempDir) Then
             MkDir(TempDir)
         End If
