@@ -150,6 +150,25 @@ Public Class SignalTests
     End Sub
 
     <Test>
+    Public Sub OtherTypePanels_StoreTheirFields()
+        Dim form = Program.Open(Program.WriteEncoded("demo.ini", Program.Demo))
+        form.List_CAN_Signal.Items(1).Selected = True
+        form.F_Formula.Text = "(D)*2"
+        form.F_UNIT.Text = "rpm"
+        form.CB_Signal_Type.SelectedIndex = 4
+        form.RC_Interval.Text = "0x10"
+        form.CB_Signal_Type.SelectedIndex = 5
+        form.txtCS_Method.Text = "CRC8"
+        form.CB_Signal_Type.SelectedIndex = 6
+        form.G_Description.Text = "engine speed"
+        form.CB_Signal_Type.SelectedIndex = 3
+        form.AC_Comment.Text = "alive"
+        Dim speed = Program.Signal(form, 0, 1)
+        Assert.AreEqual({"CRC8", "rpm", "16", "engine speed", "alive"},
+                        {speed.CAN_SIGNAL_Formula, speed.CAN_SIGNAL_UNIT, speed.ROLLING_COUNTER_INTERVAL.ToString, speed.CAN_GENERAL_DEFAULT_DESCRIPTION, speed.Signal_Comment})
+    End Sub
+
+    <Test>
     Public Sub CopyPasteRemoveAndSort()
         Dim form = Program.Open(Program.WriteEncoded("demo.ini", Program.Demo))
         form.btnSigCopy.PerformClick()
