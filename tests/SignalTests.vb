@@ -124,13 +124,16 @@ Public Class SignalTests
     <Test>
     Public Sub TypePanels_StoreTheirEditsAndCheckValues()
         Dim form = Program.Open(Program.WriteEncoded("demo.ini", Program.Demo))
-        ' Gear (V, 2 bits): a description typed in its value table, then Enter to the next row.
-        form.V_ListView.Items(2).Selected = True
-        Program.ClickCell(form.V_ListView, 2, 2)
+        ' Gear (V, 2 bits): descriptions typed down its value table, Enter moving to the next row.
+        form.V_ListView.Items(1).Selected = True
+        Program.ClickCell(form.V_ListView, 1, 2)
+        form.V_Description.Text = "Forward"
+        Program.Press(form.V_Description, Keys.Enter)
         form.V_Description.Text = "Back"
         Program.Press(form.V_Description, Keys.Enter)
         Assert.That(form.V_Description.Visible, "the next row is edited")
-        Assert.AreEqual("Back", Program.Signal(form, 0, 0).CAN_SIGNAL_VALUE_DESCRIPTION(2))
+        Assert.AreEqual({"Forward", "Back"}, Program.Signal(form, 0, 0).CAN_SIGNAL_VALUE_DESCRIPTION.Skip(1).Take(2).ToArray())
+        Assert.AreEqual({"Forward", "Back"}, {form.V_ListView.Items(1).SubItems(2).Text, form.V_ListView.Items(2).SubItems(2).Text})
         Dialogs.Answer(Dialogs.Click("OK"), Dialogs.Click("OK"))
         form.V_Abnormal_Conditional_Value.Text = "4"
         form.V_Abnormal_Conditional_Value.Text = "x"

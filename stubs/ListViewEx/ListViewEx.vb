@@ -75,10 +75,12 @@ Namespace ListViewEx
 
         ''' <summary>
         ''' Lays c over the cell with the cell's text. An editor still shown from an earlier edit is
-        ''' put away without an end event: the caller has ended that edit itself.
+        ''' put away without an end event, as the caller has ended that edit itself; its text goes
+        ''' into its cell, as at every end of an edit.
         ''' </summary>
         Public Sub StartEditing(ByVal c As Control, ByVal item As ListViewItem, ByVal subItem As Integer)
             Dim previous As Control = editor
+            If previous IsNot Nothing Then editItem.SubItems(editSubItem).Text = previous.Text
             Detach()
             If previous IsNot Nothing AndAlso previous IsNot c Then previous.Visible = False
             Dim left As Integer = item.Bounds.Left
