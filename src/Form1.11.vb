@@ -282,14 +282,6 @@ Partial Public Class Form1
 
         dbc_file_name = destFn
 
-        ' Motorola backward numbers the bits of byte b as 8 * (7 - b) + bit, byte 0 holding 63..56
-        ' as Fill_DataGridView lays it out.
-        ReDim BitFowardToBackward(63), BitBackwardToForward(63)
-        For i = 0 To 63
-            BitFowardToBackward(i) = (7 - i \ 8) * 8 + i Mod 8
-            BitBackwardToForward(BitFowardToBackward(i)) = i
-        Next
-
         dbc_status = Kvadblib.Open(dbc_handle)
         dbc_status = Kvadblib.ReadFile(dbc_handle, dbc_file_name)
 

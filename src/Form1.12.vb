@@ -30,6 +30,13 @@ Partial Public Class Form1
         bytesizecount = 0
         dlc = 0
         al = 0
+        ' Motorola backward numbers bit k of byte b as 8 * (dlc - 1 - b) + k, from the end of this
+        ' message's frame as Fill_DataGridView_DLC lays it out: with a dlc of 8, byte 0 holds 63..56.
+        dbc_status = Kvaser.Kvadblib.Kvadblib.GetMsgDlc(mh, dlc)
+        ReDim BitFowardToBackward(63)
+        For i As Integer = 0 To 63
+            BitFowardToBackward(i) = (dlc - 1 - i \ 8) * 8 + i Mod 8
+        Next
 
         ' GetNextSignal ends the loop with a status other than OK. Each call inside the loop
         ' overwrites dbc_status, so only the last one decides whether the loop goes on.

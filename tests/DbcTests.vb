@@ -56,6 +56,9 @@ Public Class DbcTests
         form = Import(dbc, "optConvertToMotorolaBkwardLSB")
         Assert.AreEqual("Motorola Backward lsb", form.lb_data_notation.Text)
         Assert.AreEqual({55, 33}, {Program.Signal(form, 0, 0).CAN_SIGNAL_LSB, Program.Signal(form, 0, 1).CAN_SIGNAL_LSB})
+        ' Body has 2 bytes, so its bits count from the end of its own frame: Doors' LSB, bit 5 of
+        ' byte 1, is bit 5.
+        Assert.AreEqual(5, Program.Signal(form, 1, 0).CAN_SIGNAL_LSB)
     End Sub
 
     <Test>
