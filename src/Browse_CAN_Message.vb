@@ -80,9 +80,12 @@ Public Class Browse_CAN_Message
                     End If
 
                 Case "RC"
-                    ' Here the interval is always decimal. Update_List_CAN_Signal follows
-                    ' DATA_IS_HEX for it.
-                    itemData(6) = CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_Formula + "," + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_UNIT + ", Interval=" + CAN_Message.CAN_SIGNALS.Item(j).ROLLING_COUNTER_INTERVAL.ToString
+                    ' The interval follows DATA_IS_HEX, as in Update_List_CAN_Signal.
+                    If DATA_IS_HEX.Checked = True Then
+                        itemData(6) = CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_Formula + "," + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_UNIT + ", Interval=" & "0x" & Hex(CAN_Message.CAN_SIGNALS.Item(j).ROLLING_COUNTER_INTERVAL)
+                    Else
+                        itemData(6) = CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_Formula + "," + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_UNIT + ", Interval=" + CAN_Message.CAN_SIGNALS.Item(j).ROLLING_COUNTER_INTERVAL.ToString
+                    End If
                     If Not CAN_Message.CAN_SIGNALS.Item(j).CAN_FORMULA_DEFAULT_DESCRIPTION.Equals("") Then
                         If DATA_IS_HEX.Checked = True Then
                             itemData(6) += (",[0x" & Hex(CAN_Message.CAN_SIGNALS.Item(j).CAN_FORMULA_DEFAULT_VALUE)) + "=" + CAN_Message.CAN_SIGNALS.Item(j).CAN_FORMULA_DEFAULT_DESCRIPTION + "]"
@@ -98,20 +101,23 @@ Public Class Browse_CAN_Message
                     temp_total_string = ""
 
 
-                    For i = 0 To (CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE.Length) - 1
-                        ' The match is exact and case-sensitive, so only entries described exactly
-                        ' "undefined value" are dropped. The description array is indexed by the
-                        ' same i, so it needs at least as many entries as CAN_SIGNAL_VALUE.
-                        If Not CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE_DESCRIPTION(i).Equals("undefined value") Then
-                            If DATA_IS_HEX.Checked = True Then
-                                ' Every kept pair ends in a comma. For example, values 0 and 1
-                                ' described Off and On give "0=Off,1=On,".
-                                temp_total_string += ("0x" & Hex(CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE(i))) + "=" + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE_DESCRIPTION(i) + ","
-                            Else
-                                temp_total_string += (CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE(i).ToString) + "=" + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE_DESCRIPTION(i) + ","
+                    ' A value list that is Nothing adds no pairs, as in Update_List_CAN_Signal.
+                    If CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE IsNot Nothing Then
+                        For i = 0 To (CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE.Length) - 1
+                            ' The match is exact and case-sensitive, so only entries described exactly
+                            ' "undefined value" are dropped. The description array is indexed by the
+                            ' same i, so it needs at least as many entries as CAN_SIGNAL_VALUE.
+                            If Not CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE_DESCRIPTION(i).Equals("undefined value") Then
+                                If DATA_IS_HEX.Checked = True Then
+                                    ' Every kept pair ends in a comma. For example, values 0 and 1
+                                    ' described Off and On give "0=Off,1=On,".
+                                    temp_total_string += ("0x" & Hex(CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE(i))) + "=" + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE_DESCRIPTION(i) + ","
+                                Else
+                                    temp_total_string += (CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE(i).ToString) + "=" + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_VALUE_DESCRIPTION(i) + ","
+                                End If
                             End If
-                        End If
-                    Next
+                        Next
+                    End If
 
                     If Not CAN_Message.CAN_SIGNALS.Item(j).CAN_FORMULA_DEFAULT_DESCRIPTION.Equals("") Then
                         If DATA_IS_HEX.Checked = True Then

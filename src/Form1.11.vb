@@ -110,7 +110,7 @@ Partial Public Class Form1
                     Loop
                     If x <> 1 Then
                         SigFileName = Mid(SigFileName, x + 1)
-                        SigFileName = Strings.Left(SigFileName, Len(SigFileName) - 4)
+                        SigFileName = Strings.Left(SigFileName, Math.Max(0, Len(SigFileName) - 4))
                     Else
                         SigFileName = "??"
                     End If
@@ -362,7 +362,7 @@ Partial Public Class Form1
                         j = InStr(signal_name, ";")
                         signal_name = Trim(Mid(signal_name, 1, j - 1))
                         cycletimes_value = Val(signal_name)
-                        msg_list(msg_list.Length - 1).CAN_TYPE = False
+                        msg_list(msg_list.Length - 1).CAN_TYPE = (cycletimes_value = 0)
                     End If
 
                     ' To translate NrOfRepeat

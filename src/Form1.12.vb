@@ -146,7 +146,6 @@ Partial Public Class Form1
             Dim temp As String = sReader.ReadLine()
             If temp.StartsWith("VAL_ ") Then
                 Tmp_delimStr = temp
-                ReDim Preserve val_descrip(val_descrip.Length)
                 str = temp.Replace("VAL_ ", "")
                 delimStr = str.Split(New Char() {" "})
                 ' Val returns 0 for an ID that does not start with a number, so such lines are
@@ -157,6 +156,7 @@ Partial Public Class Form1
                     errMsg = errMsg & "is found not been assigned to any node; it is not used & will be ignored!"
                     MsgBox(errMsg, MsgBoxStyle.Information, "Warning")
                 Else
+                    ReDim Preserve val_descrip(val_descrip.Length)
                     ' Only the low 29 bits, the width of an extended CAN ID, are kept. This clears
                     ' the extended-frame flag bit 31 that DBC sets. 2147484672 (&H80000400)
                     ' becomes 1024.
@@ -311,6 +311,7 @@ Partial Public Class Form1
             End While
             If NotationIdentifier = "" Then
                 MsgBox("dbc natation identifier not found !" & vbCrLf & vbCrLf & "Abort operation!", MsgBoxStyle.Critical, "Warning")
+                FileClose(2)
                 Return False
             End If
             While Not EOF(2)
@@ -439,7 +440,7 @@ Partial Public Class Form1
 
         '**********************************************************
         '* Init variables
-        Last_list_index = Me.data_module.CAN_Database.Count - 1
+        Last_list_index = Me.CAN_Database.Count - 1
         For TempA = 0 To Last_list_index
 
             '********************************************************
@@ -452,9 +453,9 @@ Partial Public Class Form1
     End Sub ' UpdateSortedMsgList
 
     Private Sub MsgListSortAscending()
-        ' Room for 65 entries: at most 64 messages plus the empty end marker written after them.
-        Dim CANMsgName(64) As String
-        Dim CANMsgIdx(64) As Integer
+        ' Room for every message plus the empty end marker written after them.
+        Dim CANMsgName(CAN_Database.Count) As String
+        Dim CANMsgIdx(CAN_Database.Count) As Integer
         Dim Last_list_index As Integer
         Dim TempA As Integer
         Dim TempB As Integer
@@ -533,8 +534,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MsgListSortDecending()
-        Dim CANMsgName(64) As String
-        Dim CANMsgIdx(64) As Integer
+        Dim CANMsgName(CAN_Database.Count) As String
+        Dim CANMsgIdx(CAN_Database.Count) As Integer
         Dim Last_list_index As Integer
         Dim TempA As Integer
         Dim TempB As Integer

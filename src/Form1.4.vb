@@ -115,7 +115,8 @@ Partial Public Class Form1
                     ' Set the combo box type into the corresponding value
                     ' - If the value not match with the current list V, F, B, AC, RC, CS, G and S, the value is set into empty string
 
-                    Select Case current_signal.CAN_SIGNAL_TYPE.ToUpper
+                    current_signal.CAN_SIGNAL_TYPE = e.DisplayText.Split("-")(0).Trim.ToUpper
+                    Select Case current_signal.CAN_SIGNAL_TYPE
                         Case "V"
                             CB_Signal_Type.SelectedIndex = 0
                             e.DisplayText = CB_Signal_Type.SelectedItem.ToString.TrimStart.TrimEnd
@@ -143,6 +144,7 @@ Partial Public Class Form1
                         ' An unknown type blanks the cell and marks the type as missing.
                         Case Else
                             signal_type_error = True
+                            current_signal.CAN_SIGNAL_TYPE = ""
                             e.DisplayText = ""
                     End Select
 
@@ -332,7 +334,7 @@ Partial Public Class Form1
             ' The limit is the largest unsigned value that fits in the signal's stored bit length,
             ' not the value now typed in the bit length box. For example, 8 bits gives 2^8 - 1 =
             ' 255.
-            Dim max_Signal_Startup_Value As Long = 2 ^ current_signal.CAN_SIGNAL_BITS - 1
+            Dim max_Signal_Startup_Value As Double = 2 ^ current_signal.CAN_SIGNAL_BITS - 1
 
             If SignalStartupValue > max_Signal_Startup_Value Then
                 MessageBox.Show("Please provide a startup value between 0 and " + max_Signal_Startup_Value.ToString,

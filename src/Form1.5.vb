@@ -304,7 +304,7 @@ Exit_Loop:
         If HEX_DEC_CHECK(V_Abnormal_Conditional_Value.Text, result) = True Then
             ' This is the largest raw value the signal can hold. For example, 8 bits give 2^8 - 1
             ' = 255.
-            Dim bit_value As Integer = CInt(2 ^ current_signal.CAN_SIGNAL_BITS - 1)
+            Dim bit_value As Double = 2 ^ current_signal.CAN_SIGNAL_BITS - 1
             If result > bit_value Then
                 MessageBox.Show("Please provide a conditional value between 0 and " & bit_value.ToString, "Conditional value out of range", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 V_Abnormal_Conditional_Value.BackColor = Color.Yellow
@@ -383,7 +383,7 @@ Exit_Loop:
         F_Conditional_Value.BackColor = System.Drawing.Color.FromArgb(224, 224, 224)
         Dim result As Long
         If HEX_DEC_CHECK(F_Conditional_Value.Text, result) = True Then
-            Dim bit_value As Integer = CInt(2 ^ current_signal.CAN_SIGNAL_BITS - 1)
+            Dim bit_value As Double = 2 ^ current_signal.CAN_SIGNAL_BITS - 1
             If result > bit_value Then
                 MessageBox.Show("Please provide a conditional value between 0 and " & bit_value.ToString, "Conditional value out of range", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 F_Conditional_Value.BackColor = Color.Yellow

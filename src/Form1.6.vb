@@ -72,10 +72,8 @@ Partial Public Class Form1
         Dim TEMP_VALUE As Long
         ' True means the text parsed as decimal or hex and TEMP_VALUE holds the number.
         If HEX_DEC_CHECK(B_Abnormal_Conditional_Value.Text, TEMP_VALUE) Then
-            Dim temp_max_value As Integer
+            Dim temp_max_value As Double
             ' This is the largest raw value the signal's bits can hold: 8 bits give 2^8 - 1 = 255.
-            ' For 32 bits or more the result exceeds Integer, and the assignment raises
-            ' OverflowException.
             temp_max_value = 2 ^ current_signal.CAN_SIGNAL_BITS - 1
             If TEMP_VALUE > temp_max_value Then
                 MessageBox.Show("Please provide a conditional value between 0 and " _
@@ -278,7 +276,7 @@ Partial Public Class Form1
             current_signal.CAN_FORMULA_DEFAULT_VALUE = 0
         Else
             If HEX_DEC_CHECK(RC_Conditional_Value.Text, TEMP_VALUE) Then
-                Dim temp_max_value As Integer
+                Dim temp_max_value As Double
                 temp_max_value = 2 ^ current_signal.CAN_SIGNAL_BITS - 1
                 If TEMP_VALUE > temp_max_value Then
                     MessageBox.Show("Please provide a conditional value between 0 and " & _
@@ -336,9 +334,8 @@ Partial Public Class Form1
         If Flag_Clear_Object Then Exit Sub
         RC_Interval.BackColor = Color.FromArgb(224, 224, 224)
         Dim temp_value As Long
-        If HEX_DEC_CHECK(RC_Interval.Text, temp_value) Then
-            ' CInt narrows the parsed Long, so a value outside Integer range raises
-            ' OverflowException.
+        ' A value outside Integer range is refused like text that does not parse.
+        If HEX_DEC_CHECK(RC_Interval.Text, temp_value) AndAlso Integer.MinValue <= temp_value AndAlso temp_value <= Integer.MaxValue Then
             current_signal.ROLLING_COUNTER_INTERVAL = CInt(temp_value)
             CAN_Database(current_can_index).CAN_SIGNALS(current_signal_index) = current_signal
             Update_List_CAN_Signal(current_signal_index, current_signal)

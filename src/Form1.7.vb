@@ -11,7 +11,7 @@ Partial Public Class Form1
         File += "//************************************************" & vbNewLine
         File += "@FileType:WT CAN Message Data Initialisation File" & vbNewLine
         File += "@Title: " & TB_Project_Title.Text & vbNewLine
-        File += "@DataNotation:MN_FLSB" & vbNewLine
+        File += "@DataNotation:" & data_notation & vbNewLine
         File += vbNewLine
 
         For I As Integer = 0 To CAN_Database.Count - 1

@@ -265,7 +265,7 @@ Public Class Initialisation_Form
     ''' <summary>
     ''' Two passes over the file: the first collects BO_ message IDs, ending with -1; the second
     ''' collects BA_ attribute lines that name a BO_. Form1's ID array must hold every accepted ID
-    ''' plus the -1, and abSrcString holds at most 2000 lines plus the "" marker.
+    ''' plus the -1, and abSrcString grows by 2000 lines whenever it is full.
     ''' </summary>
     Public Sub DBC_vExtractIntervalTime(dbcFN As String)
         Dim abCycleID() As Integer
@@ -305,7 +305,7 @@ Public Class Initialisation_Form
                 sIDx = Trim$(Mid(sSrcMsg, 4, Len(sSrcMsg) - 4))
                 iPos = InStr(sIDx, " ")
                 sIDx = Trim$(Mid(sIDx, 1, iPos))
-                ID = CULng("&H" + sIDx)
+                ID = CULng(sIDx)
                 If ID < 67108864 Then
                     abCycleID(iDestPos) = Val(sIDx)
                     iDestPos += 1
@@ -322,6 +322,7 @@ Public Class Initialisation_Form
         While Not EOF(1)
             sSrcMsg = Form1.ReadAscStr(1)
             If (Mid(sSrcMsg, 1, 4) = "BA_ " And InStr(sSrcMsg, " BO_ ") <> 0) Then
+                If iSrcPos = UBound(abSrcString) Then ReDim Preserve abSrcString(iSrcPos + 2000)
                 abSrcString(iSrcPos) = sSrcMsg
                 iSrcPos += 1
             End If
@@ -389,7 +390,7 @@ Public Class Initialisation_Form
     End Sub
 
     ''' <summary>
-    ''' Returns "" when the ID is not listed. The search stops at the first entry equal to 0.
+    ''' Returns "" when the ID is not listed. The search stops at the -1 end marker.
     ''' </summary>
     Public Function DBC_sGetCycleTime(iID As Integer) As String
         Dim iPos1 As Integer, iDest As Integer
@@ -404,7 +405,7 @@ Public Class Initialisation_Form
         ID = 0
         nCount = UBound(Form1.Form1_abDBCCycleTimeID)
         For iDest = 0 To nCount
-            If Form1.Form1_abDBCCycleTimeID(iDest) = 0 Then Exit For
+            If Form1.Form1_abDBCCycleTimeID(iDest) = -1 Then Exit For
             If Form1.Form1_abDBCCycleTimeID(iDest) = iID Then
                 sDest = Form1.Form1_abDBCCycleTimeStr(iDest)
                 Exit For
@@ -511,6 +512,7 @@ Public Class Initialisation_Form
 
         For iCount = 0 To UBound(Form1.Form1_abCM_SG_)
             sLine = Trim(Form1.Form1_abCM_SG_(iCount))
+            If sLine = "" Then Exit For
             If Mid(sLine, 1, 8) = "CM_ SG_ " Then
                 sLine = Mid(sLine, 9, Len(sLine) - 8)
                 iPos = InStr(sLine, " ")
@@ -671,13 +673,14 @@ Public Class Initialisation_Form
             ' Same 29-bit mask as the comment lookup, so IDs carrying higher flag bits still match
             ' the plain ID.
             iIDx = Val(sTemp) And 536870911
-            iPos1 = InStr(sLine, sTemp3)
+            ' The name is the word after the ID, so "Gear" does not match "MyGear".
+            iPos1 = If(Mid(sLine, iTemp + 1, Len(sTemp3)) = sTemp3, iTemp + 1, 0)
 
             ' check for iD or / except the extra bit
             If iTempID = iIDx And Not iPos1 = 0 Then
                 ' strip out ID
                 iTemp = iPos1 + Len(S) + 1
-                iPos1 = sLine.LastIndexOf(";")
+                iPos1 = sLine.LastIndexOf(";") + 1
                 If iPos1 <= iTemp Then
                     Continue For
                 End If

@@ -116,10 +116,12 @@ Public Class New_Data_Module
                 strChar = ""
             End If
 
-            ' Text after the last NewLine marker is still in line_buffer when EOF ends the loop,
-            ' and it is not parsed.
             line_buffer = line_buffer & strChar
         Loop
+        ' Text after the last NewLine marker is still in line_buffer when EOF ends the loop.
+        If Len(line_buffer) > 6 AndAlso Not (Process_Line(line_buffer)) Then
+            syntaxError.Add(line_buffer)
+        End If
 
         'Closes.
         FileClose(1)
@@ -475,16 +477,15 @@ Public Class New_Data_Module
             End If
 
             ' Signals are kept in ascending LSB order. The new signal goes before the first one
-            ' with a larger LSB, or is appended when the last one's LSB is smaller. An equal LSB
-            ' earlier in the list is passed over, so the new signal lands after it. If the equal
-            ' one is last in the list, neither branch matches and the new signal is not added.
+            ' with a larger LSB, or is appended when the last one's LSB is not larger. An equal LSB
+            ' earlier in the list is passed over, so the new signal lands after it.
             If CAN_Database(idx).CAN_SIGNALS.Count = 0 Then
                 ' CAN_Database holds boxed CAN_MESSAGE copies. CAN_SIGNALS returns the ArrayList
                 ' they share, so adding through it updates the stored message.
                 CAN_Database(idx).CAN_SIGNALS.Add(signal)
             Else
                 For j As Integer = 0 To CAN_Database(idx).CAN_SIGNALS.Count - 1
-                    If (CAN_Database(idx).CAN_SIGNALS(j).CAN_SIGNAL_LSB < signal.CAN_SIGNAL_LSB) And (j = (CAN_Database(idx).CAN_SIGNALS.Count - 1)) Then
+                    If (CAN_Database(idx).CAN_SIGNALS(j).CAN_SIGNAL_LSB <= signal.CAN_SIGNAL_LSB) And (j = (CAN_Database(idx).CAN_SIGNALS.Count - 1)) Then
                         CAN_Database(idx).CAN_SIGNALS.Add(signal)
                         Exit For
                     Else
@@ -634,7 +635,7 @@ Public Class New_Data_Module
                                         signal.Signal_Comment = buffer(i).Replace("{", "").Replace("}", "").TrimStart().TrimEnd()
                                     ElseIf buffer(i).IndexOf("[") >= 0 And buffer(i).IndexOf("]") >= 0 Then
                                         If buffer(i).IndexOf("=") >= 0 Then
-                                            value_str = (buffer(i).Substring(0, buffer(i).IndexOf("=")))
+                                            value_str = (buffer(i).Substring(1, buffer(i).IndexOf("=") - 1))
                                             If value_str.ToUpper.IndexOf("DEFAULT") >= 0 Then
                                                 signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION = buffer(i).Remove(0, buffer(i).IndexOf("=") + 1)
                                                 signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION = signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION.Substring(0, signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION.Length - 1)
@@ -676,7 +677,7 @@ Public Class New_Data_Module
                                         signal.Signal_Comment = buffer(i).Replace("{", "").Replace("}", "").TrimStart().TrimEnd()
                                     ElseIf buffer(i).IndexOf("[") >= 0 And buffer(i).IndexOf("]") >= 0 Then
                                         If buffer(i).IndexOf("=") >= 0 Then
-                                            value_str = (buffer(i).Substring(0, buffer(i).IndexOf("=")))
+                                            value_str = (buffer(i).Substring(1, buffer(i).IndexOf("=") - 1))
                                             signal.CAN_FORMULA_DEFAULT_DESCRIPTION = buffer(i).Remove(0, buffer(i).IndexOf("=") + 1)
                                             signal.CAN_FORMULA_DEFAULT_DESCRIPTION = signal.CAN_FORMULA_DEFAULT_DESCRIPTION.Substring(0, signal.CAN_FORMULA_DEFAULT_DESCRIPTION.Length - 1)
                                             Try
@@ -738,7 +739,7 @@ Public Class New_Data_Module
                                             signal.CAN_FORMULA_DEFAULT_DESCRIPTION = buffer(i).Remove(0, buffer(i).IndexOf("=") + 1)
                                             signal.CAN_FORMULA_DEFAULT_DESCRIPTION = signal.CAN_FORMULA_DEFAULT_DESCRIPTION.Substring(0, signal.CAN_FORMULA_DEFAULT_DESCRIPTION.Length - 1)
                                             Try
-                                                value_str = buffer(i).Substring(0, buffer(i).IndexOf("="))
+                                                value_str = buffer(i).Substring(1, buffer(i).IndexOf("=") - 1)
                                                 If value_str.ToUpper.IndexOf("0X") >= 0 Then
                                                     signal.CAN_FORMULA_DEFAULT_VALUE = Convert.ToInt64 _
                                                         (value_str.Remove(0, value_str.ToUpper.IndexOf("X") + 1), 16)
@@ -854,7 +855,7 @@ Public Class New_Data_Module
                                             signal.CAN_FORMULA_DEFAULT_DESCRIPTION = buffer(i).Remove(0, buffer(i).IndexOf("=") + 1)
                                             signal.CAN_FORMULA_DEFAULT_DESCRIPTION = signal.CAN_FORMULA_DEFAULT_DESCRIPTION.Substring(0, signal.CAN_FORMULA_DEFAULT_DESCRIPTION.Length - 1)
                                             Try
-                                                value_str = buffer(i).Substring(0, buffer(i).IndexOf("="))
+                                                value_str = buffer(i).Substring(1, buffer(i).IndexOf("=") - 1)
                                                 If value_str.ToUpper.IndexOf("0X") >= 0 Then
                                                     signal.CAN_FORMULA_DEFAULT_VALUE = Convert.ToInt64 _
                                                         (value_str.Remove(0, value_str.ToUpper.IndexOf("X") + 1), 16)
@@ -907,7 +908,7 @@ Public Class New_Data_Module
                                         signal.Signal_Comment = buffer(i).Replace("{", "").Replace("}", "").TrimStart().TrimEnd()
                                     ElseIf buffer(i).IndexOf("[") >= 0 And buffer(i).IndexOf("]") >= 0 Then
                                         If buffer(i).IndexOf("=") >= 0 Then
-                                            value_str = (buffer(i).Substring(0, buffer(i).IndexOf("=")))
+                                            value_str = (buffer(i).Substring(1, buffer(i).IndexOf("=") - 1))
                                             If value_str.ToUpper.IndexOf("DEFAULT") >= 0 Then
                                                 signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION = buffer(i).Remove(0, buffer(i).IndexOf("=") + 1)
                                                 signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION = signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION.Substring(0, signal.CAN_GENERAL_OTHER_DEFAULT_DESCRIPTION.Length - 1)
@@ -944,7 +945,7 @@ Public Class New_Data_Module
                         CAN_Database(idx).CAN_SIGNALS.Add(signal)
                     Else
                         For signal_idx = 0 To CAN_Database(idx).CAN_SIGNALS.Count - 1
-                            If (CAN_Database(idx).CAN_SIGNALS(signal_idx).CAN_SIGNAL_LSB < signal.CAN_SIGNAL_LSB) And (signal_idx = (CAN_Database(idx).CAN_SIGNALS.Count - 1)) Then
+                            If (CAN_Database(idx).CAN_SIGNALS(signal_idx).CAN_SIGNAL_LSB <= signal.CAN_SIGNAL_LSB) And (signal_idx = (CAN_Database(idx).CAN_SIGNALS.Count - 1)) Then
                                 CAN_Database(idx).CAN_SIGNALS.Add(signal)
                                 Exit For
                             Else
@@ -1396,7 +1397,7 @@ Public Class New_Data_Module
                             Else
                                 tempvalue2 = Convert.ToDouble(op2)
                             End If
-                            If op2.Equals(0) Then
+                            If tempvalue2 = 0 Then
                                 'Division by zero
                                 Return 0
                             End If
@@ -1514,7 +1515,7 @@ Public Class New_Data_Module
                                 msgRepeat = Convert.ToInt64(str)
                             End If
                         Catch ex As Exception
-                            msgInterval = 1
+                            msgRepeat = 1
                         End Try
                 End Select
             Next
@@ -1609,7 +1610,7 @@ Public Class New_Data_Module
                         Try
                             msgRepeat = Convert.ToInt64(buffer(index))
                         Catch ex As Exception
-                            msgInterval = 1
+                            msgRepeat = 1
                         End Try
                 End Select
             Next

@@ -17,6 +17,11 @@ Public Class FileTests
         ' One grid row per data byte: Body has a DLC of 2.
         form.List_CAN_Message.SelectedIndex = 1
         Assert.AreEqual(2, form.DataGridView1.Rows.Count)
+        ' A repeat field that does not parse leaves the interval and the default repeat.
+        Dim records = Program.Demo.ToArray()
+        records(4) = "@Event,512,Body,2,S,50,x"
+        form = Program.Open(Program.WriteEncoded("repeat.ini", records))
+        Assert.AreEqual({50, 1}, {form.CAN_Database(1).CAN_INTERVAL, form.CAN_Database(1).CAN_REPEAT})
     End Sub
 
     <Test>
@@ -52,9 +57,17 @@ Public Class FileTests
 
     <Test>
     Public Sub Open_OldLayout_LoadsAndSaveAsksAboutTheOldVersion()
-        Dim file = Program.WriteFile("old.ini", Program.DemoOld)
+        ' Each type's default in brackets, with a decimal value.
+        Dim file = Program.WriteFile("old.ini", Program.DemoOld.Concat({
+            "0x100,Engine,Spare,24,4,0,S,[5=Five]",
+            "0x100,Engine,Counter,28,4,0,RC,(D),I=10,[14=Stuck]",
+            "0x100,Engine,Temp,32,8,0,F,(D)-40,degC,[250=Invalid]",
+            "0x200,Body,Locks,4,4,0,B,b0:Front,[12=Locked]",
+            "0x200,Body,Lamp,8,4,0,G,lamp,[9=Off]"}).ToArray())
         Dim form = Program.Open(file)
+        Assert.AreEqual(2, Dialogs.Seen.Count, "no syntax error")
         Assert.AreEqual({"Engine", "Body"}, Names(form.List_CAN_Message))
+        Assert.AreEqual({5, 14, 250, 12, 9}, {Program.Signal(form, 0, 2), Program.Signal(form, 0, 3), Program.Signal(form, 0, 4), Program.Signal(form, 1, 1), Program.Signal(form, 1, 2)}.Select(Function(s) s.CAN_FORMULA_DEFAULT_VALUE).ToArray())
         Assert.AreEqual("Demo old", form.TB_Project_Title.Text)
         Assert.AreEqual({"Park", "Drive", "Reverse"}, Program.Signal(form, 0, 0).CAN_SIGNAL_VALUE_DESCRIPTION.Take(3).ToArray())
         Dialogs.Answer(Dialogs.Click("Cancel"))

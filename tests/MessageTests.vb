@@ -40,6 +40,8 @@ Public Class MessageTests
         Assert.AreEqual({"Existing CAN Message ID found", "Identifier value out of range", "Identifier value out of range"},
                         Dialogs.Seen.Skip(3).Where(Function(t) t <> "CAN Message").ToArray())
         Assert.AreEqual(2, form.CAN_Database.Count)
+        form.MsgNameDecendingToolStripMenuItem.PerformClick()
+        Assert.AreEqual({"Ext", "Engine"}, form.List_CAN_Message.Items.Cast(Of String).ToArray())
     End Sub
 
     <Test>
@@ -95,6 +97,17 @@ Public Class MessageTests
         form.BTN_REMOVE_CAN_MSG.PerformClick()
         Assert.AreEqual(0, form.List_CAN_Message.Items.Count)
         Assert.AreEqual("", form.CAN_Message_Info.Text)
+    End Sub
+
+    <Test>
+    Public Sub Sort_MoreThan64Messages()
+        Dim headers = Enumerable.Range(1, 65).Select(Function(i) "@Periodic," & i & ",M" & (i + 100) & ",8,S,100,1")
+        Dim form = Program.Open(Program.WriteEncoded("many.ini", {"WT CAN Message Data Initialisation File,01000000,T,MN_FLSB"}.Concat(headers).ToArray()))
+        form.MsgNameDecendingToolStripMenuItem.PerformClick()
+        Assert.AreEqual({"M165", "M164"}, form.List_CAN_Message.Items.Cast(Of String).Take(2).ToArray())
+        form.MsgNameAscendingToolStripMenuItem.PerformClick()
+        Assert.AreEqual({"M101", "M102"}, form.List_CAN_Message.Items.Cast(Of String).Take(2).ToArray())
+        Assert.AreEqual(65, form.CAN_Database.Count)
     End Sub
 
     <Test>

@@ -39,6 +39,13 @@ Public Class SignalTests
         Assert.AreEqual("F", lever.CAN_SIGNAL_TYPE)
         Assert.AreEqual({"Lever", "2", "3", "5", "F - Formulae"}, Cells(form, 0))
         Assert.AreEqual(0, Dialogs.Seen.Count - 2, "no warning")
+        ' A type typed by hand instead of picked from the list.
+        Program.ClickCell(form.List_CAN_Signal, 0, 5)
+        form.CB_Signal_Type.SelectedIndex = -1
+        form.CB_Signal_Type.Text = "b"
+        Program.Press(form.CB_Signal_Type, Keys.Enter)
+        Assert.AreEqual("B", Program.Signal(form, 0, 0).CAN_SIGNAL_TYPE)
+        Assert.AreEqual("B - Bitwise", Cells(form, 0)(4))
     End Sub
 
     <Test>
@@ -150,6 +157,26 @@ Public Class SignalTests
         Dim doors = Program.Signal(form, 1, 0)
         Assert.AreEqual("Boot", doors.CAN_SIGNAL_BIT_DESCRIPTION(Array.IndexOf(doors.CAN_SIGNAL_BIT_POSITION, 3))(0))
         Assert.AreEqual("Boot", form.B_ListView.Items(3).SubItems(2).Text)
+    End Sub
+
+    <Test>
+    Public Sub ConditionalValues_OfA32BitSignal_AreStored()
+        Dim form = OpenMessage("IN_FLSB", "256,Wide,0,32,0,F,(D),,{}")
+        form.F_Conditional_Value.Text = "5"
+        Assert.AreEqual(5, Program.Signal(form, 0, 0).CAN_FORMULA_DEFAULT_VALUE)
+        form.CB_Signal_Type.SelectedIndex = 2
+        form.B_Abnormal_Conditional_Value.Text = "6"
+        Assert.AreEqual(6, Program.Signal(form, 0, 0).CAN_FORMULA_DEFAULT_VALUE)
+        form.CB_Signal_Type.SelectedIndex = 4
+        form.RC_Conditional_Value.Text = "7"
+        Assert.AreEqual(7, Program.Signal(form, 0, 0).CAN_FORMULA_DEFAULT_VALUE)
+    End Sub
+
+    <Test>
+    Public Sub ColumnSorter_ComparesNumbersByTheirValue()
+        Dim big As New ListViewItem({"0", "1,500"}), small As New ListViewItem({"1", "200"})
+        Assert.Greater(New CAN3_Writer.clsListviewSorter(1, SortOrder.Ascending).Compare(big, small), 0)
+        Assert.Less(New CAN3_Writer.clsListviewSorter(1, SortOrder.Descending).Compare(big, small), 0)
     End Sub
 
     <Test>
