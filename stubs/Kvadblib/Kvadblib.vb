@@ -1,6 +1,6 @@
 ' Stand-in for the Kvadblib DBC database library, which no package registry serves.
 ' A small reader of a DBC file's BO_ messages, SG_ signals and CM_ SG_ comments, with only the
-' members that CAN3 Writer calls (Form1.11.vb, Form1.12.vb).
+' members that CAN3 Writer calls (Form1.DbcImport.vb, Form1.DbcSignalsAndSorting.vb).
 Imports System.Collections.Generic
 Imports System.Text.RegularExpressions
 

@@ -1,6 +1,72 @@
 Partial Class Form1
     Inherits System.Windows.Forms.Form
 
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblProjectTitle As System.Windows.Forms.Label
+    Friend WithEvents TB_Project_Title As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Group_CAN_Message_Control As System.Windows.Forms.GroupBox
+    Friend WithEvents List_CAN_Message As System.Windows.Forms.ListBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents gbControlPanel As System.Windows.Forms.GroupBox
+    Friend WithEvents BTN_REMOVE_CAN_MSG As System.Windows.Forms.Button
+    Friend WithEvents BTN_UPDATE_CAN_MSG As System.Windows.Forms.Button
+    Friend WithEvents BTN_REMOVE_Signal As System.Windows.Forms.Button
+    Friend WithEvents List_CAN_Signal As ListViewEx.ListViewEx
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents NUD_Startup_Value As System.Windows.Forms.NumericUpDown
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents CAN_Message_Info As System.Windows.Forms.Label
+    Friend WithEvents Transmission_Info As System.Windows.Forms.Label
+    Friend WithEvents TB_Signal_Name As System.Windows.Forms.TextBox
+    Friend WithEvents CB_Signal_Type As System.Windows.Forms.ComboBox
+    Friend WithEvents BTN_Insert_Signal As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents F_UNIT As System.Windows.Forms.TextBox
+    Friend WithEvents F_Formula As System.Windows.Forms.TextBox
+    Friend WithEvents F_Conditional_Description As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents gbDummyBox As System.Windows.Forms.GroupBox
+    Friend WithEvents gbTypeG As System.Windows.Forms.GroupBox
+    Friend WithEvents G_Description As System.Windows.Forms.RichTextBox
+    Friend WithEvents gbTypeRC As System.Windows.Forms.GroupBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents RC_Unit As System.Windows.Forms.TextBox
+    Friend WithEvents RC_Formula As System.Windows.Forms.TextBox
+    Friend WithEvents gbTypeB As System.Windows.Forms.GroupBox
+    Friend WithEvents B_ListView As ListViewEx.ListViewEx
+    Friend WithEvents ColumnHeader8 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader9 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader10 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents B_Description As System.Windows.Forms.TextBox
+    Friend WithEvents gbTypeV As System.Windows.Forms.GroupBox
+    Friend WithEvents V_Default_Conditional_Value_Description As System.Windows.Forms.TextBox
+    Friend WithEvents V_ListView As ListViewEx.ListViewEx
+    Friend WithEvents ColumnHeader11 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader12 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader13 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents V_Description As System.Windows.Forms.TextBox
     Friend WithEvents NUD_Signal_Startup_Value As System.Windows.Forms.TextBox
     Friend WithEvents NUD_Signal_Start_Bit As System.Windows.Forms.TextBox
     Friend WithEvents NUD_Signal_Bit_Length As System.Windows.Forms.TextBox
