@@ -28,7 +28,6 @@ Partial Public Class Form1
         Dim SigFileName As String
         Dim Srcfs As FileStream
         Dim aFileName As String
-        Dim tmpTxt As String
 
         Dim aTmp As String
         Dim result_txt As String
@@ -152,7 +151,6 @@ Partial Public Class Form1
                         Dim unicode_sw As StreamWriter
                         newStreamReader = New FileStream(dbc_file_name, IO.FileMode.Open, IO.FileAccess.Read)
                         unicode_sw = New StreamWriter(dbc_unicode, False, System.Text.Encoding.Unicode) ' open new file to write
-                        tmpTxt = ""
                         Dim codePlg As Encoding
                         codePlg = Encoding.GetEncoding(UnicodeCodePageGB2312)
                         ReDim mydata(1)
@@ -198,7 +196,6 @@ Partial Public Class Form1
 
                             ' The final pass still writes whatever it collected. A file ending in
                             ' LF therefore gets one extra empty line in the .unidbc copy.
-                            tmpTxt = aFileName
                             unicode_sw.WriteLine(aFileName)
 
                         End While

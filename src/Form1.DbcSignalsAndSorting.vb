@@ -19,7 +19,7 @@ Partial Public Class Form1
         Dim tmp_signal As New New_Data_Module.CAN_SIGNAL
         Dim sh As New Kvaser.Kvadblib.Kvadblib.SignalHnd
         Dim scount As Integer
-        Dim bytesizecount, bytecount, si_counter, dlc, totalBitSize As Integer
+        Dim bytecount, si_counter, dlc, totalBitSize As Integer
         Dim al As Integer
         Dim SignEncode As Kvaser.Kvadblib.Kvadblib.SignalEncoding
         Dim DefinedPhys As Double
@@ -27,7 +27,6 @@ Partial Public Class Form1
         scount = 0
         bytecount = 0
         si_counter = 0
-        bytesizecount = 0
         dlc = 0
         al = 0
         ' Motorola backward numbers bit k of byte b as 8 * (dlc - 1 - b) + k, from the end of this
@@ -41,7 +40,6 @@ Partial Public Class Form1
         ' GetNextSignal ends the loop with a status other than OK. Each call inside the loop
         ' overwrites dbc_status, so only the last one decides whether the loop goes on.
         dbc_status = Kvaser.Kvadblib.Kvadblib.GetFirstSignal(mh, sh)
-        bytesizecount = 0
 
         While dbc_status = Kvaser.Kvadblib.Kvadblib.Status.OK
             Dim New_SIGNAL As New New_Data_Module.CAN_SIGNAL
@@ -175,7 +173,6 @@ Partial Public Class Form1
                         errMsg = "Error found in the following line:" & vbCrLf & vbCrLf & Tmp_delimStr & vbCrLf & vbCrLf
                         errMsg = errMsg & "Operation aborted !"
                         MsgBox(errMsg, MsgBoxStyle.Critical, "Warning")
-                        Get_Signal_Value = val_descrip
                         sReader.Close()
                         Get_Signal_Value = Nothing
                         Exit Function
@@ -613,11 +610,7 @@ Partial Public Class Form1
     End Sub
 #Region "Paste List Signal"
     Private Sub btnSigCopy_Click(sender As Object, e As EventArgs) Handles btnSigCopy.Click
-        Dim TempSignal As New_Data_Module.CAN_SIGNAL
-        Dim Sig_index As Integer = current_signal_index
-        TempSignal = current_signal
-
-        SignalCopy = TempSignal
+        SignalCopy = current_signal
     End Sub
 
     ''' <summary>
@@ -676,6 +669,5 @@ Partial Public Class Form1
 #End Region
 
     Private Sub V_ListView_SelectedIndexChanged(sender As Object, e As EventArgs) Handles V_ListView.SelectedIndexChanged
-        Dim TabIndexNo As Integer = 7
     End Sub
 End Class 'Form1

@@ -195,12 +195,10 @@ Exit_Loop:
                 SignalValue(1) = I.ToString
             End If
             If temp_signal.CAN_SIGNAL_VALUE Is Nothing = False Then
-                Dim SignalNoValue As Long = Convert.ToInt64(I)
                 ' This looks up the raw value, not the row position, so stored values need not be
                 ' contiguous or in order.
                 Dim ValueIdx As Integer = Array.IndexOf(temp_signal.CAN_SIGNAL_VALUE, Convert.ToInt64(I))
                 If ValueIdx >= 0 Then
-                    Dim SignalDefinition As String = temp_signal.CAN_SIGNAL_VALUE_DESCRIPTION(ValueIdx)
                     ' The "undefined value" placeholder is shown as an empty cell.
                     If temp_signal.CAN_SIGNAL_VALUE_DESCRIPTION(ValueIdx).Equals("undefined value") = True Then
                         SignalValue(2) = ""
@@ -237,7 +235,6 @@ Exit_Loop:
                 Dim temp_e As New SubItemEndEditingEventArgs(V_ListView.Items(V_ListView.SelectedIndices(0)), 2, V_Description.Text, False)
                 V_listView_SubItem_EndEditing(sender, temp_e)
                 Application.DoEvents()
-                Dim Current_Index As Integer = V_ListView.SelectedIndices(0)
 
                 If V_ListView.SelectedIndices(0) >= 0 And V_ListView.SelectedIndices(0) < V_ListView.Items.Count - 1 Then
                     V_ListView.Items(V_ListView.SelectedIndices(0) + 1).Selected = True

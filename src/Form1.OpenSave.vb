@@ -296,11 +296,6 @@ Partial Public Class Form1
         Dim result As Integer, I As Integer, s11 As String
         Dim TEMPfileName As String = "CAN3Writer.tmp"
         Dim TEMPfileFullName As String
-        Dim bOutByte(0 To 15) As Byte
-        Dim byOutChar As Byte
-
-        byOutChar = 0  'Clear the useless Warning message
-
 
         ' With no name yet (Nothing or empty), Save behaves as Save As.
         If current_file_name Is Nothing Then
@@ -367,12 +362,10 @@ Partial Public Class Form1
                 ' keys the Open check undoes.
                 Dim strData As String = Me.New_Generate_File()
                 Dim bytArray(0 To 2) As Byte
-                Dim strInBuf As String = ""
                 Dim intPos As Integer
                 Dim strChar As String
                 For intPos = 0 To strData.Length - 1
                     strChar = Mid(strData, intPos + 1, 1)
-                    strInBuf = strInBuf & strChar
                     TextToUnicode(bytArray, strChar)
                     OutCharToFile(bytArray(0), CByte(123))
                     OutCharToFile(bytArray(1), CByte(255))

@@ -18,7 +18,6 @@ Partial Public Class Form1
         Dim charBytes() As Byte
         Dim firstByte As Byte, secondByte As Byte
         Dim lineText As String = ""
-        Dim result As String
         Dim gbEncoding As System.Text.Encoding
         Dim part As String = ""
         gbEncoding = System.Text.Encoding.GetEncoding(UnicodeCodePageGB2312)
@@ -46,8 +45,7 @@ Partial Public Class Form1
                 lineText += part
             End If
         Loop
-        result = lineText
-        Return result
+        Return lineText
     End Function
 
     ''' <summary>

@@ -204,20 +204,7 @@ Partial Public Class Form1
             G_Description.Text = temp_signal.CAN_GENERAL_DEFAULT_DESCRIPTION
         End If
 
-        Dim MyLength As Integer
-        Dim u32 As System.Text.UnicodeEncoding = New _
-          System.Text.UnicodeEncoding()
-
-        Dim UTF As System.Text.UnicodeEncoding = New _
-          System.Text.UnicodeEncoding()
-
-        Dim MyString As String = current_signal.Signal_Comment
-
-        MyLength = Len(MyString)
-
-        Dim MyByte() As Byte = u32.GetBytes(MyString)
-        Dim MyNewString As String = u32.GetString(MyByte)
-        G_Comment.Text = MyNewString
+        G_Comment.Text = current_signal.Signal_Comment
 
     End Sub
 
@@ -230,9 +217,7 @@ Partial Public Class Form1
 
     Private Sub G_Comment_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles G_Comment.TextChanged
         If Flag_Clear_Object Then Exit Sub
-        Dim my_comment As String
-        my_comment = G_Comment.Text
-        current_signal.Signal_Comment = my_comment
+        current_signal.Signal_Comment = G_Comment.Text
         CAN_Database(current_can_index).CAN_SIGNALS(current_signal_index) = current_signal
         Update_List_CAN_Signal(current_signal_index, current_signal)
     End Sub

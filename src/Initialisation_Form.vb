@@ -123,8 +123,6 @@ Public Class Initialisation_Form
     ''' </summary>
     Private Function ExtractFileName(srcFN As String) As String
         Dim iPos1 As Integer, iLen As Integer
-        Dim sTemp As String
-        Dim s As String
 
         iLen = Len(srcFN)
         For iPos1 = iLen To 1 Step -1
@@ -133,9 +131,7 @@ Public Class Initialisation_Form
             End If
         Next iPos1
 
-        sTemp = Mid(srcFN, iPos1 + 1, iLen - iPos1)
-        s = sTemp
-        Return s
+        Return Mid(srcFN, iPos1 + 1, iLen - iPos1)
 
 
     End Function
@@ -145,8 +141,6 @@ Public Class Initialisation_Form
     ''' Cancel on every path, including the early Exit Sub ones.
     ''' </summary>
     Private Sub btnConvertToCAN3Format_Click(sender As Object, e As EventArgs) Handles btnConvertToCAN3Format.Click
-        Dim iPos As Integer, iPos1 As Integer
-        Dim nTotalLine As Integer
         Dim bConverted As Boolean = False
         Dim sMsg As String
 
@@ -280,8 +274,6 @@ Public Class Initialisation_Form
         Dim nCount As Integer
         Dim nCount2 As Integer
         Dim sTemp1 As String
-        Dim nValue1 As Integer
-        Dim sTemp3 As String
 
 
         abCycleID = Form1.Form1_abDBCCycleTimeID
@@ -393,16 +385,12 @@ Public Class Initialisation_Form
     ''' Returns "" when the ID is not listed. The search stops at the -1 end marker.
     ''' </summary>
     Public Function DBC_sGetCycleTime(iID As Integer) As String
-        Dim iPos1 As Integer, iDest As Integer
+        Dim iDest As Integer
         Dim nCount As Integer
-        Dim sTemp As String
-        Dim ID As Integer
         Dim sDest As String
-        Dim abTemp As Array
 
         sDest = ""
         iDest = 0
-        ID = 0
         nCount = UBound(Form1.Form1_abDBCCycleTimeID)
         For iDest = 0 To nCount
             If Form1.Form1_abDBCCycleTimeID(iDest) = -1 Then Exit For
@@ -425,18 +413,11 @@ Public Class Initialisation_Form
         Dim sTemp As String
         Dim bHigh As Byte
         Dim bLow As Byte
-        Dim sHighLow As String
         Dim z As System.Text.UnicodeEncoding = New System.Text.UnicodeEncoding()
         Dim s As String
-        Dim idx As Integer, idx1 As Integer
-        Dim s2 As String
-        Dim s1 As String
-        Dim iCount As Integer
-        Dim iPos As Integer
+        Dim idx1 As Integer
 
         s = ""
-        s1 = ""
-        idx = 0
         idx1 = 0
         ReDim bVal(1)
 
@@ -446,8 +427,6 @@ Public Class Initialisation_Form
             FileGet(1, bLow) ' remove f next track
             FileGet(1, bHigh)
             s = ""
-            s1 = ""
-            sHighLow = ""
 
             While Not EOF(1)
                 FileGet(1, bLow)
@@ -504,8 +483,6 @@ Public Class Initialisation_Form
 
         Dim sLine As String = Trim(ID)
         Dim iTempID As Integer = Val(sLine)
-        Dim sTemp As String = Space(1) & ID & Space(1)
-        Dim sTemp2 As String = S
 
         DBC_iGetCM_SG_ = ""
 
@@ -529,9 +506,6 @@ Public Class Initialisation_Form
                         sLine = Trim(Mid(sLine, iPos, Len(sLine) - iPos + 1))
                         iPos = InStr(sLine, " ")
                         If iPos <> 0 Then
-                            sIDx = Trim(Mid(sLine, 1, iPos))
-
-                            sTemp1 = S & " "
                             sTemp1 = ""
 
 
@@ -576,19 +550,12 @@ Public Class Initialisation_Form
         Dim sTemp As String
         Dim bHigh As Byte
         Dim bLow As Byte
-        Dim sHighLow As String
         Dim z As System.Text.UnicodeEncoding = New System.Text.UnicodeEncoding()
         Dim s As String
-        Dim idx As Integer, idx1 As Integer
-        Dim s2 As String
-        Dim s1 As String
-        Dim iCount As Integer
-        Dim iPos As Integer
+        Dim idx1 As Integer
 
 
         s = ""
-        s1 = ""
-        idx = 0
         idx1 = 0
         ReDim bVal(1)
 
@@ -599,8 +566,6 @@ Public Class Initialisation_Form
             FileGet(1, bHigh)
 
             s = ""
-            s1 = ""
-            sHighLow = ""
 
             While Not EOF(1)
                 FileGet(1, bLow)
@@ -638,20 +603,16 @@ Public Class Initialisation_Form
         Dim sTemp As String
         Dim iCount As Integer = 0
         Dim iIDx As Integer
-        Dim sIDx As String
         Dim iTemp As Integer
         Dim sTemp1 As String
         Dim sTemp2 As String
         Dim nStart As Integer
-        Dim nEnd As Integer
         Dim sPart() As String
-        Dim nCount As Integer
         Dim iPos1 As Integer
         Dim s1 As String
 
         Dim sLine As String = Trim(ID)
         Dim iTempID As Integer = Val(sLine)
-        Dim sTemp0 As String = Space(1) & ID & Space(1)
 
         Dim sTemp3 As String = S + Space(1)
 

@@ -78,21 +78,10 @@ Public Class New_Data_Module
 
         Dim line_buffer As String
         Dim strChar As String
-        Dim byReadData() As Byte
-        Dim byLowData As Byte
-        Dim strUniData As Byte()
-        Dim UniEncoding As UnicodeEncoding
 
         line_buffer = ""
 
-        ReDim byReadData(1)
-        ReDim strUniData(15)
-        byLowData = 0
-
-        Dim number As Integer
         strChar = ""
-        UniEncoding = New UnicodeEncoding
-        number = 0
 
         syntaxError.Clear()
         'Start Reading a Binary
@@ -105,7 +94,6 @@ Public Class New_Data_Module
                 ' Lines of 6 characters or fewer are discarded without being parsed, counted or
                 ' reported.
                 If Len(line_buffer) > 6 Then
-                    number = number + 1
                     If Not (Process_Line(line_buffer)) Then
                         syntaxError.Add(line_buffer)
                     End If
@@ -515,12 +503,8 @@ Public Class New_Data_Module
         Dim reader As IO.StreamReader = IO.File.OpenText(FileName)
 
         Dim Header() As String
-        Dim msgtype As Boolean
-        Dim count As Integer
         Dim index As Integer
 
-        Dim namestart As Integer
-        Dim nameend As Integer
         Dim commandtext As String
         Dim buffer() As String
         Dim msgID As Integer
@@ -577,15 +561,9 @@ Public Class New_Data_Module
                     End If
 
                 ElseIf Not str_line.Trim.Equals("") Then
-                    msgtype = False
-
                     ' Cuts off a trailing "//" or "@" comment before splitting.
                     str_line = str_line.Replace("//", "@")
                     str_line = str_line.Split("@")(0)
-
-                    namestart = str_line.IndexOf("(")
-                    nameend = str_line.IndexOf(")")
-                    count = nameend - namestart
 
                     ' Fields are 0 message ID, 2 name, 3 LSB, 4 bits, 5 startup value, 6 type
                     ' command, and 7 onward type-specific entries. Field 1 is not read.
@@ -1014,8 +992,7 @@ Public Class New_Data_Module
             End If
         Next
 
-        Dim message As CAN_MESSAGE
-        Return message
+        Return Nothing
     End Function
 
     ''' <summary>
