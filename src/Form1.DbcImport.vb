@@ -4,8 +4,6 @@ Imports System.Security.Permissions
 Imports System.Runtime.InteropServices
 Imports System.IO
 
-Imports New_Data_Module
-
 Imports System.Text.Encoding
 
 

@@ -1,5 +1,4 @@
 Imports Microsoft.Win32
-Imports kvadblibCLSNET
 Imports ListViewEx
 
 Partial Public Class Form1

@@ -1,4 +1,3 @@
-Imports kvadblibCLSNET
 Imports ListViewEx
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

@@ -2,8 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports Microsoft.Win32
 
-Imports Microsoft.VisualBasic.Compatibility
-
 Partial Public Class Form1
 	Inherits System.Windows.Forms.Form
 #Region "Functions"

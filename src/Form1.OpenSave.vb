@@ -1,7 +1,6 @@
 Imports System.Math
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports kvadblibCLSNET
 Imports System.ComponentModel
 
 Partial Public Class Form1

@@ -2,7 +2,6 @@ Option Explicit On
 Option Strict Off
 
 Imports System.IO.File
-Imports CANKVADBLib
 
 Imports System
 

@@ -1,6 +1,5 @@
 Imports System.Text
 Imports System.IO
-Imports kvadblibCLSNET
 
 Public Class New_Data_Module
     Private FileName As String
