@@ -250,7 +250,7 @@ Partial Public Class Form1
         Dim signal_value_max As Integer
         Dim cycle_time, signal_name As String
         Dim cycletimes_value As Integer
-        Dim x, y, i, j As Integer
+        Dim x, i, j As Integer
         Dim sig_value As Integer
         Dim flag As Boolean
         Dim msg_comment, signal_comment As String
@@ -313,16 +313,14 @@ Partial Public Class Form1
                 msg_list(msg_list.Length - 1).CAN_NAME = msg_name
                 msg_list(msg_list.Length - 1).CAN_TYPE = True
 
-                y = Val(msg_list(msg_list.Length - 1).CAN_ID)
-
                 ' *******************************************************************************
                 ' <F1> - With new dbc file loading flow, Check for Period/NrOfRepeat/SendType
                 ' *******************************************************************************
 
                 msg_list(msg_list.Length - 1).CAN_INTERVAL = 100
 
-                ' Cycle time, CM_SG_ and VAL_ lookups are keyed by the decimal ID in y.
-                cycle_time = Initialisation_Form.DBC_sGetCycleTime(y)
+                ' Cycle time, CM_SG_ and VAL_ lookups are keyed by the decimal ID in msg_id.
+                cycle_time = Initialisation_Form.DBC_sGetCycleTime(msg_id)
                 If cycle_time = "" Then
                     last_msg_name = msg_list(msg_list.Length - 1).CAN_ID
                     If last_msg_name <> "0" Then
@@ -391,7 +389,7 @@ Partial Public Class Form1
                     Var_Signal = msg_list(msg_list.Length - 1).CAN_SIGNALS(i)
 
                     signal_name = Trim(Var_Signal.CAN_SIGNAL_NAME) ' Get the signal name to progress the CM_SG_ lookup
-                    signal_comment = Initialisation_Form.DBC_iGetCM_SG_(Trim(Str(y)), signal_name) ' Get the signal name to progress the CM_SG_ lookup
+                    signal_comment = Initialisation_Form.DBC_iGetCM_SG_(Trim(Str(msg_id)), signal_name) ' Get the signal name to progress the CM_SG_ lookup
 
                     ' The changed signal is written back into the list so the comment is kept.
                     If signal_comment <> "" Then ' detected an signal nam with Comment
@@ -474,7 +472,7 @@ Partial Public Class Form1
                                     ' example, 4 bits gives 15.
                                     signal_value_max = Math.Pow(2, Tmp_sig.CAN_SIGNAL_BITS) - 1
                                     For x = 0 To UBound(dbc_values(i).value)
-                                        sig_value = Val(dbc_values(i).value(x))
+                                        sig_value = dbc_values(i).value(x)
                                         If sig_value > signal_value_max Then
                                             flag = True
                                             Exit For
@@ -497,7 +495,7 @@ Partial Public Class Form1
                                             Dim new_des(0 To signal_value_max) As String
                                             ' To reset all the values in this dbc_name  to < 2^ bits
                                             For x = 0 To UBound(dbc_values(i).value)
-                                                sig_value = Val(dbc_values(i).value(x))
+                                                sig_value = dbc_values(i).value(x)
                                                 If sig_value <= signal_value_max Then
                                                     new_value(sig_value) = dbc_values(i).value(x)
                                                     new_des(sig_value) = dbc_values(i).value_description(x)
@@ -522,7 +520,7 @@ Partial Public Class Form1
                                     ' If the lookup returns True, whatever it leaves in the two
                                     ' Array variables is used. Otherwise the possibly trimmed
                                     ' dbc_values arrays are used.
-                                    If Initialisation_Form.DBC_iGetVAL_(Trim(Str(y)), signal_name, Tmp_dgc_value, Tmp_dgc_des) Then
+                                    If Initialisation_Form.DBC_iGetVAL_(Trim(Str(msg_id)), signal_name, Tmp_dgc_value, Tmp_dgc_des) Then
                                         Tmp_sig.CAN_SIGNAL_VALUE = Tmp_dgc_value
                                         Tmp_sig.CAN_SIGNAL_VALUE_DESCRIPTION = Tmp_dgc_des
                                     Else

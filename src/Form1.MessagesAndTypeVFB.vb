@@ -186,7 +186,7 @@ Exit_Loop:
         gbDummyBox.SendToBack()
 
         '* Push the information to the list
-        For I As Integer = 0 To 2 ^ CInt(temp_signal.CAN_SIGNAL_BITS) - 1
+        For I As Integer = 0 To 2 ^ temp_signal.CAN_SIGNAL_BITS - 1
             Dim SignalValue(2) As String
             If DATA_IS_HEX.Checked = True Then
                 SignalValue(1) = "0x" & Hex(I)

@@ -147,10 +147,10 @@ Partial Public Class Form1
             ' The save routines write each character as two bytes, XORed with 123 and then 255;
             ' these reads undo the same keys on the first two bytes.
             FileGet(1, byData1)
-            byData1 = byData1 Xor CByte(123)
+            byData1 = byData1 Xor 123
             FileGet(1, byData2)
-            byData2 = byData2 Xor CByte(255)
-            s12 = CStr(Chr(byData1)) + CStr(Chr(byData2))
+            byData2 = byData2 Xor 255
+            s12 = Chr(byData1) & Chr(byData2)
 
             If s12.ToUpper.Equals("WT") Then
                 'no unicode char detected
@@ -366,8 +366,8 @@ Partial Public Class Form1
                 For intPos = 0 To strData.Length - 1
                     strChar = Mid(strData, intPos + 1, 1)
                     TextToUnicode(bytArray, strChar)
-                    OutCharToFile(bytArray(0), CByte(123))
-                    OutCharToFile(bytArray(1), CByte(255))
+                    OutCharToFile(bytArray(0), 123)
+                    OutCharToFile(bytArray(1), 255)
                 Next
 
                 FileClose(1)
@@ -463,8 +463,8 @@ Partial Public Class Form1
             For intPos = 0 To strData.Length - 1
                 strChar = Mid(strData, intPos + 1, 1)
                 TextToUnicode(bytArray, strChar)
-                OutCharToFile(bytArray(0), CByte(123))
-                OutCharToFile(bytArray(1), CByte(255))
+                OutCharToFile(bytArray(0), 123)
+                OutCharToFile(bytArray(1), 255)
             Next
             FileClose(1)
 

@@ -270,7 +270,7 @@ Partial Public Class Form1
                     RC_Conditional_Value.BackColor = Color.Yellow
                 Else
                     RC_Conditional_Value.BackColor = Color.FromArgb(224, 224, 224)
-                    current_signal.CAN_FORMULA_DEFAULT_VALUE = CLng(TEMP_VALUE)
+                    current_signal.CAN_FORMULA_DEFAULT_VALUE = TEMP_VALUE
                 End If
             Else
                 If RC_Conditional_Value.Text.ToUpper.Equals("0X") Then

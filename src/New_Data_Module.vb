@@ -421,7 +421,7 @@ Public Class New_Data_Module
                                         Dim newset(1) As String
                                         signal.CAN_SIGNAL_BIT_DESCRIPTION(0) = newset
 
-                                        signal.CAN_SIGNAL_BIT_POSITION(0) = Convert.ToInt32(bitposition)
+                                        signal.CAN_SIGNAL_BIT_POSITION(0) = bitposition
                                         signal.CAN_SIGNAL_BIT_DESCRIPTION(0)(0) = bitdescription
                                     Else
                                         ' Both arrays grow by one, then the new last description
@@ -862,7 +862,7 @@ Public Class New_Data_Module
                                                 Dim newset(1) As String
                                                 signal.CAN_SIGNAL_BIT_DESCRIPTION(0) = newset
 
-                                                signal.CAN_SIGNAL_BIT_POSITION(0) = Convert.ToInt32(bitPosition)
+                                                signal.CAN_SIGNAL_BIT_POSITION(0) = bitPosition
                                                 signal.CAN_SIGNAL_BIT_DESCRIPTION(0)(0) = bitDescription
                                             Else
                                                 ReDim Preserve signal.CAN_SIGNAL_BIT_POSITION(signal.CAN_SIGNAL_BIT_POSITION.Length)
@@ -1292,7 +1292,7 @@ Public Class New_Data_Module
                 dest = Space(1000)
                 result = Space(1000)
 
-                If Formula_Parser.FormulaParserLib_GetStatement(index, op1, op2, operation, dest, result) <> 1 Then Return Convert.ToInt32(0)
+                If Formula_Parser.FormulaParserLib_GetStatement(index, op1, op2, operation, dest, result) <> 1 Then Return 0
 
                 ' After trailing spaces are trimmed, the last remaining character is also cut. A
                 ' field left empty makes the length -1, which Left$ rejects, and the Catch then
