@@ -10,7 +10,7 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub Fill_DataGridView(notation As Integer)
         ' Motorola or Intel notation
-        If notation = 4 Or notation = 5 Then
+        If notation = CAN3Format.MotorolaBackwardlsb Or notation = CAN3Format.MotorolaBackwardmsb Then
             ' byte_list must already hold a list before this is called, since Clear is called on
             ' it.
             byte_list.Clear()
@@ -74,7 +74,7 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub Fill_DataGridView_DLC(notation As Integer, dlc As Integer)
         Fill_DataGridView(notation)
-        Dim first_row As Integer = If(notation = 4 Or notation = 5, 8 - dlc, 0)
+        Dim first_row As Integer = If(notation = CAN3Format.MotorolaBackwardlsb Or notation = CAN3Format.MotorolaBackwardmsb, 8 - dlc, 0)
         For row As Integer = 7 To 0 Step -1
             If row < first_row Or row >= first_row + dlc Then
                 byte_list.RemoveAt(row)

@@ -577,17 +577,17 @@ Partial Public Class Form1
             ' Any other format type leaves data_notation, the label and the grid unchanged.
             Case CAN_Format_type.signal_Motorola_forward
                 data_notation = "MN_FLSB"
-                data_notation_idx = 2
+                data_notation_idx = New_Data_Module.DATA_NOTATION.MN_FLSB
                 lb_data_notation.Text = "Motorola Forward lsb"
                 Fill_DataGridView(data_notation_idx)
             Case CAN_Format_type.signal_Motorola_backward
                 data_notation = "MN_BLSB"
-                data_notation_idx = 4
+                data_notation_idx = New_Data_Module.DATA_NOTATION.MN_BLSB
                 lb_data_notation.Text = "Motorola Backward lsb"
                 Fill_DataGridView(data_notation_idx)
             Case CAN_Format_type.signal_Intel
                 data_notation = "IN_FLSB"
-                data_notation_idx = 0
+                data_notation_idx = New_Data_Module.DATA_NOTATION.IN_FLSB
                 lb_data_notation.Text = "Intel Standard (Forward lsb)"
                 Fill_DataGridView(data_notation_idx)
         End Select

@@ -51,12 +51,13 @@ Partial Public Class Form1
             ' The DLC is read again for each signal, and the last value read sets the bit range
             ' below. A message with no signals leaves al at 0.
             dbc_status = Kvaser.Kvadblib.Kvadblib.GetMsgDlc(mh, al) ' CAN3 format(DLC varietas length)
-            If SignEncode = 0 Then 'Intel type
+            If SignEncode = Kvaser.Kvadblib.Kvadblib.SignalEncoding.Intel Then 'Intel type
                 Intel_Count = Intel_Count + 1
-            ElseIf SignEncode = 1 Then 'Motorola type
-                ' In format type 4, Motorola start bits are converted through BitFowardToBackward
-                ' here. The ordering pass below then matches the converted values.
-                If iCAN3FormatType = 4 Then
+            ElseIf SignEncode = Kvaser.Kvadblib.Kvadblib.SignalEncoding.Motorola Then 'Motorola type
+                ' For Motorola backward, Motorola start bits are converted through
+                ' BitFowardToBackward here. The ordering pass below then matches the converted
+                ' values.
+                If iCAN3FormatType = CAN_Format_type.signal_Motorola_backward Then
                     New_SIGNAL.CAN_SIGNAL_LSB = BitFowardToBackward(New_SIGNAL.CAN_SIGNAL_LSB)
                 End If
                 Motorola_Count = Motorola_Count + 1
@@ -99,7 +100,7 @@ Partial Public Class Form1
         totalBitSize = ((al) * 8) - 1
         ' Signals are emitted by ascending start bit. A signal whose start bit lies outside
         ' 0..totalBitSize is left out. Signals that share a start bit keep their read order.
-        If iCAN3FormatType = 0 Or iCAN3FormatType = 2 Then
+        If iCAN3FormatType = CAN_Format_type.signal_Intel Or iCAN3FormatType = CAN_Format_type.signal_Motorola_forward Then
             For bytecount = 0 To totalBitSize Step 1
                 For scount = 0 To si_counter - 1 Step 1
                     tmp_signal = Signal_List(scount)
@@ -116,8 +117,8 @@ Partial Public Class Form1
                 For scount = 0 To si_counter - 1
                     tmp_signal = Signal_List(scount)
                     System.Windows.Forms.Application.DoEvents()
-                    ' Format types other than 0 and 2 walk the bits in the order given by
-                    ' BitFowardToBackward.
+                    ' Format types other than Intel and Motorola forward walk the bits in the order
+                    ' given by BitFowardToBackward.
                     If tmp_signal.CAN_SIGNAL_LSB = BitFowardToBackward(bytecount) Then
                         Tmp_Signal_List.Add(tmp_signal)
                     End If
@@ -285,7 +286,7 @@ Partial Public Class Form1
             MsgBox(AscStr, MsgBoxStyle.Critical, "Warning")
             Return False
         Else
-            NotationFormat = CInt(NotationFormat = 200)
+            NotationFormat = CInt(NotationFormat = CAN3Format.NotationIntel)
             ' FileClose without arguments closes every file opened with FileOpen, so file number 2
             ' is free to use.
             FileClose()
@@ -297,11 +298,11 @@ Partial Public Class Form1
                 ' Markers are matched anywhere in a line, including names and comments. A line
                 ' with both markers counts as "@0".
                 If InStr(1, AscStr, "@0", CompareMethod.Text) <> 0 Then
-                    NotationFormat = 201
+                    NotationFormat = CAN3Format.NotationMotorola
                     NotationIdentifier = "@1"
                     Exit While
                 ElseIf InStr(1, AscStr, "@1", CompareMethod.Text) <> 0 Then
-                    NotationFormat = 200
+                    NotationFormat = CAN3Format.NotationIntel
                     NotationIdentifier = "@0"
                     Exit While
                 End If

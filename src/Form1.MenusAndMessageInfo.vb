@@ -55,18 +55,18 @@ Partial Public Class Form1
             ' Each notation code maps to the index passed to Fill_DataGridView. Any other returned
             ' code leaves the index and label as they were.
             If data_notation.Equals("MN_FLSB") Then
-                data_notation_idx = 2
+                data_notation_idx = New_Data_Module.DATA_NOTATION.MN_FLSB
                 lb_data_notation.Text = "Motorola Forward lsb"
 
                 Fill_DataGridView(data_notation_idx)
             ElseIf data_notation.Equals("MN_BLSB") Then
 
-                data_notation_idx = 4
+                data_notation_idx = New_Data_Module.DATA_NOTATION.MN_BLSB
                 lb_data_notation.Text = "Motorola Backward lsb"
 
                 Fill_DataGridView(data_notation_idx)
             ElseIf data_notation.Equals("IN_FLSB") Then
-                data_notation_idx = 0
+                data_notation_idx = New_Data_Module.DATA_NOTATION.IN_FLSB
                 lb_data_notation.Text = "Intel (Standard) Forward lsb"
 
                 Fill_DataGridView(data_notation_idx)

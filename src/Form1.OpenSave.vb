@@ -208,17 +208,17 @@ Partial Public Class Form1
             ' other value leaves the earlier notation, label and grid as they were.
             If data_module.DataNotation = New_Data_Module.DATA_NOTATION.MN_FLSB Then
                 data_notation = "MN_FLSB"
-                data_notation_idx = 2
+                data_notation_idx = New_Data_Module.DATA_NOTATION.MN_FLSB
                 lb_data_notation.Text = "Motorola Forward lsb"
                 Call Fill_DataGridView(data_notation_idx)
             ElseIf data_module.DataNotation = New_Data_Module.DATA_NOTATION.MN_BLSB Then
                 data_notation = "MN_BLSB"
-                data_notation_idx = 4
+                data_notation_idx = New_Data_Module.DATA_NOTATION.MN_BLSB
                 lb_data_notation.Text = "Motorola Backward lsb"
                 Call Fill_DataGridView(data_notation_idx)
             ElseIf data_module.DataNotation = New_Data_Module.DATA_NOTATION.IN_FLSB Then
                 data_notation = "IN_FLSB"
-                data_notation_idx = 0
+                data_notation_idx = New_Data_Module.DATA_NOTATION.IN_FLSB
                 lb_data_notation.Text = "Intel (Standard) Forward lsb"
                 Call Fill_DataGridView(data_notation_idx)
             End If

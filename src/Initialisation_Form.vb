@@ -8,7 +8,7 @@ Public Class Initialisation_Form
     ''' <summary>
     ''' 200 selects the Intel path and 201 the Motorola path.
     ''' </summary>
-    Private SrcDBCNotation As Integer = 200
+    Private SrcDBCNotation As Integer = Form1.CAN3Format.NotationIntel
 
     Public isNew As Boolean
 
@@ -75,14 +75,14 @@ Public Class Initialisation_Form
             btnConvertToCAN3Format.Enabled = True
             btnConvertToCAN3Format.Visible = True
 
-            ' Any iDBCType other than 200 is handled as Motorola. SrcDBCNotation keeps the choice
-            ' for the Convert button.
-            If iDBCType = 200 Then
+            ' Any iDBCType other than NotationIntel is handled as Motorola. SrcDBCNotation keeps the
+            ' choice for the Convert button.
+            If iDBCType = Form1.CAN3Format.NotationIntel Then
                 optConvertToIntelForLSB.Enabled = True
                 optConvertToIntelForLSB.Checked = True
                 gbConvertdbc.Text = "Loaded Intel dbc file: " & sMsg
 
-                SrcDBCNotation = 200
+                SrcDBCNotation = Form1.CAN3Format.NotationIntel
 
                 gbConvertToIntel.Text = "Convert to CAN3 Intel Notation"
             Else
@@ -91,7 +91,7 @@ Public Class Initialisation_Form
                 optConvertToMotorolaForLSB.Checked = True
                 gbConvertdbc.Text = "Loaded Motorola dbc file: " & sMsg
 
-                SrcDBCNotation = 201
+                SrcDBCNotation = Form1.CAN3Format.NotationMotorola
                 gbConvertToMotorola.Text = "Convert to CAN3 Motorola Notation"
 
             End If
@@ -193,17 +193,16 @@ Public Class Initialisation_Form
         Application.DoEvents()
 
         lblpbDescription.Visible = False
-        ' Mode 0 is Intel, 2 is Motorola forward lsb and 4 is Motorola backward lsb. A False
-        ' result leaves the form open.
-        If SrcDBCNotation = 200 Then
-            If Form1.loadDbcToCAN3IniDatabase(SrcDBCFN, 0) = False Then Exit Sub
+        ' A False result leaves the form open.
+        If SrcDBCNotation = Form1.CAN3Format.NotationIntel Then
+            If Form1.loadDbcToCAN3IniDatabase(SrcDBCFN, Form1.CAN_Format_type.signal_Intel) = False Then Exit Sub
             sMsg = "Convert sucessfully to CAN3 INTEL Notation format" & vbCrLf & vbCrLf
             bConverted = True
         Else
             If optConvertToMotorolaForLSB.Checked Then
-                If Form1.loadDbcToCAN3IniDatabase(SrcDBCFN, 2) = False Then Exit Sub
+                If Form1.loadDbcToCAN3IniDatabase(SrcDBCFN, Form1.CAN_Format_type.signal_Motorola_forward) = False Then Exit Sub
             ElseIf optConvertToMotorolaBkwardLSB.Checked Then
-                If Form1.loadDbcToCAN3IniDatabase(SrcDBCFN, 4) = False Then Exit Sub
+                If Form1.loadDbcToCAN3IniDatabase(SrcDBCFN, Form1.CAN_Format_type.signal_Motorola_backward) = False Then Exit Sub
             Else
                 MsgBox("Please select the Motorola format you would like to convert to!", vbExclamation, "Warning")
                 Exit Sub

@@ -10,7 +10,7 @@ Public Class New_Data_Module
     ''' methods. Any other value makes Get_Raw_Data_Value return 0 and Set_Raw_Data_value write
     ''' nothing.
     ''' </summary>
-    Public DataNotation As Integer = 2
+    Public DataNotation As Integer = DATA_NOTATION.MN_FLSB
 
     Public Enum DATA_NOTATION
         IN_FLSB = 0
@@ -55,7 +55,7 @@ Public Class New_Data_Module
         Database_Ready = False
         FileValidation = False
         ' Reset before parsing so that a header line can override it.
-        DataNotation = 2
+        DataNotation = DATA_NOTATION.MN_FLSB
         Project_Title = ""
         ' isPrevious selects the older text reader; otherwise the encoded reader runs.
         If (isPrevious) Then
@@ -179,13 +179,13 @@ Public Class New_Data_Module
                 ' Unknown notation tokens fall back to Motorola forward (2).
                 Select Case line.Split(",")(3).TrimStart().TrimEnd()
                     Case "MN_FLSB"
-                        Me.DataNotation = 2
+                        Me.DataNotation = DATA_NOTATION.MN_FLSB
                     Case "MN_BLSB"
-                        Me.DataNotation = 4
+                        Me.DataNotation = DATA_NOTATION.MN_BLSB
                     Case "IN_FLSB"
-                        Me.DataNotation = 0
+                        Me.DataNotation = DATA_NOTATION.IN_FLSB
                     Case Else
-                        Me.DataNotation = 2 'default
+                        Me.DataNotation = DATA_NOTATION.MN_FLSB 'default
                 End Select
 
 
@@ -542,12 +542,12 @@ Public Class New_Data_Module
                     ElseIf (str_line.ToUpper.IndexOf("TITLE") >= 0) Then
                         Project_Title = str_line.Split(":")(1).TrimStart().TrimEnd()
                     ElseIf (str_line.ToUpper.IndexOf("DATANOTATION") >= 0) Then
-                        ' Only MN_FLSB is acted on, and the constructor already set 2, so
+                        ' Only MN_FLSB is acted on, and the constructor already set it, so
                         ' older-format files always use Motorola forward order.
                         If Not (str_line.Split(":")(1).TrimStart().TrimEnd().Equals("MN_FLSB")) Then
 
                         Else
-                            DataNotation = 2
+                            DataNotation = DATA_NOTATION.MN_FLSB
                         End If
                     ElseIf str_line.IndexOf("Msg") >= 0 Or str_line.IndexOf("MSG") >= 0 Or str_line.IndexOf("msg") >= 0 Then
                         ' A header is recognised by "Msg" in one of three casings. A header that
@@ -1058,7 +1058,7 @@ Public Class New_Data_Module
         Dim bit_idx As Integer
         Dim idx As Integer
 
-        If DataNotation.Equals(2) Then 'Motorola Forward LSB
+        If DataNotation = DATA_NOTATION.MN_FLSB Then 'Motorola Forward LSB
             ' In Motorola forward order, bits advance upward inside a byte. On reaching a byte
             ' boundary they continue in the previous byte, not the next one.
             byte_idx = Math.Floor(lsb / 8)
@@ -1087,7 +1087,7 @@ Public Class New_Data_Module
             Catch ex As Exception
                 Application.DoEvents()
             End Try
-        ElseIf DataNotation.Equals(4) Then 'Motorola Backward LSB
+        ElseIf DataNotation = DATA_NOTATION.MN_BLSB Then 'Motorola Backward LSB
             byte_idx = Math.Floor(lsb / 8)
             Try
                 ' Backward and Intel orders walk bits upward and move to the next higher byte at
@@ -1110,7 +1110,7 @@ Public Class New_Data_Module
             Catch ex As Exception
                 Application.DoEvents()
             End Try
-        ElseIf DataNotation.Equals(0) Then 'Intel Forward LSB
+        ElseIf DataNotation = DATA_NOTATION.IN_FLSB Then 'Intel Forward LSB
             byte_idx = Math.Floor(lsb / 8)
             Try
                 For idx = lsb To lsb + bits - 1
@@ -1137,7 +1137,7 @@ Public Class New_Data_Module
     ''' DataNotation other than 0, 2 or 4 no branch runs and the function returns 0.
     ''' </summary>
     Public Function Get_Raw_Data_Value(ByVal lsb As Int32, ByVal bits As Integer, ByVal data() As Byte) As Int64
-        If DataNotation.Equals(2) Then 'Motorola Forward LSB
+        If DataNotation = DATA_NOTATION.MN_FLSB Then 'Motorola Forward LSB
             Dim tmp_raw_value As String = ""
             Dim hex_value As String = ""
             ' The bytes are joined as hex text with data(0) leftmost, so data(0) becomes the most
@@ -1177,7 +1177,7 @@ Public Class New_Data_Module
 
             Return signal_value
 
-        ElseIf DataNotation.Equals(4) Then 'Motorola Backward LSB
+        ElseIf DataNotation = DATA_NOTATION.MN_BLSB Then 'Motorola Backward LSB
             Dim tmp_raw_value As String = ""
             Dim hex_value As String = ""
             ' Here each byte is prepended in ascending order, so data(7) ends up leftmost and
@@ -1210,7 +1210,7 @@ Public Class New_Data_Module
 
             Return signal_value
 
-        ElseIf DataNotation.Equals(0) Then 'Intel Forward LSB
+        ElseIf DataNotation = DATA_NOTATION.IN_FLSB Then 'Intel Forward LSB
             Dim tmp_raw_value As String = ""
             Dim hex_value As String = ""
             hex_value = Hex((data(0) And 240) >> 4) + Hex(data(0) And 15)
