@@ -22,7 +22,7 @@ Public Class Browse_CAN_Message
         ' value takes effect before the list is built.
         Call Update_CAN_Message_Information()
 
-        Dim i As Integer, j As Integer, l As Integer
+        Dim i As Integer, j As Integer, bit_entry As Integer
 
         '***********Load Item***********
         List_CAN_Signal.Items.Clear()
@@ -156,12 +156,12 @@ Public Class Browse_CAN_Message
                     ' or above that count is never shown. With 0 bits the loop does not run.
                     For i = 0 To (CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_BITS - 1)
                         If CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_BIT_POSITION IsNot Nothing Then
-                            l = Array.IndexOf(CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_BIT_POSITION, i)
-                            If l >= 0 Then '-1 indicates item not in array
+                            bit_entry = Array.IndexOf(CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_BIT_POSITION, i)
+                            If bit_entry >= 0 Then '-1 indicates item not in array
                                 ' Only the first element of the matching description entry is
                                 ' shown. For example, 4 bits with positions {0,2} give
                                 ' ",b0:x,b2:y" with a leading comma.
-                                temp_total_string += "," + "b" + i.ToString + ":" + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_BIT_DESCRIPTION(l)(0)
+                                temp_total_string += "," + "b" + i.ToString + ":" + CAN_Message.CAN_SIGNALS.Item(j).CAN_SIGNAL_BIT_DESCRIPTION(bit_entry)(0)
                             End If
                         End If
                     Next
@@ -228,7 +228,7 @@ Public Class Browse_CAN_Message
     Private Sub Update_List_CAN_Signal(ByVal SIGNAL_INDEX As Integer, ByVal temp_signal As CAN_SIGNAL)
         Dim itemData(6) As String
         Dim temp_total_string As String
-        Dim i As Integer, l As Integer
+        Dim i As Integer, bit_entry As Integer
 
         itemData(1) = temp_signal.CAN_SIGNAL_NAME
         If DATA_IS_HEX.Checked = True Then
@@ -336,11 +336,11 @@ Public Class Browse_CAN_Message
                 ' text so that a checkbox toggle rewrites rows consistently.
                 For i = 0 To (temp_signal.CAN_SIGNAL_BITS - 1)
                     If temp_signal.CAN_SIGNAL_BIT_POSITION IsNot Nothing Then
-                        l = Array.IndexOf(temp_signal.CAN_SIGNAL_BIT_POSITION, i)
-                        If l >= 0 Then '-1 indicates item not in array
-                            ' The description is taken from index l of the position array, not
-                            ' from bit index i. The two arrays must line up entry for entry.
-                            temp_total_string += "," + "b" + i.ToString & ":" & temp_signal.CAN_SIGNAL_BIT_DESCRIPTION(l)(0)
+                        bit_entry = Array.IndexOf(temp_signal.CAN_SIGNAL_BIT_POSITION, i)
+                        If bit_entry >= 0 Then '-1 indicates item not in array
+                            ' The description is taken from index bit_entry of the position array,
+                            ' not from bit index i. The two arrays must line up entry for entry.
+                            temp_total_string += "," + "b" + i.ToString & ":" & temp_signal.CAN_SIGNAL_BIT_DESCRIPTION(bit_entry)(0)
                         End If
                     End If
                 Next

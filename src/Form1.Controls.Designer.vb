@@ -67,9 +67,9 @@ Partial Class Form1
     Friend WithEvents ColumnHeader12 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader13 As System.Windows.Forms.ColumnHeader
     Friend WithEvents V_Description As System.Windows.Forms.TextBox
-    Friend WithEvents NUD_Signal_Startup_Value As System.Windows.Forms.TextBox
-    Friend WithEvents NUD_Signal_Start_Bit As System.Windows.Forms.TextBox
-    Friend WithEvents NUD_Signal_Bit_Length As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Signal_Startup_Value As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Signal_Start_Bit As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Signal_Bit_Length As System.Windows.Forms.TextBox
     Friend WithEvents F_Conditional_Value As System.Windows.Forms.TextBox
     Friend WithEvents RC_Interval As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox

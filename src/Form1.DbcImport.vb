@@ -145,12 +145,12 @@ Partial Public Class Form1
                         aFileName = Mid(dbc_file_name, 1, x)
                         Dim dbc_unicode As String = aFileName & ".unidbc"
 
-                        Dim newStreamReader As FileStream
+                        Dim dbcFileStream As FileStream
                         Dim unicode_sw As StreamWriter
-                        newStreamReader = New FileStream(dbc_file_name, IO.FileMode.Open, IO.FileAccess.Read)
+                        dbcFileStream = New FileStream(dbc_file_name, IO.FileMode.Open, IO.FileAccess.Read)
                         unicode_sw = New StreamWriter(dbc_unicode, False, System.Text.Encoding.Unicode) ' open new file to write
-                        Dim codePlg As Encoding
-                        codePlg = Encoding.GetEncoding(UnicodeCodePageGB2312)
+                        Dim gbEncoding As Encoding
+                        gbEncoding = Encoding.GetEncoding(UnicodeCodePageGB2312)
                         ReDim mydata(1)
                         lblpbDscription.Visible = True
                         lblpbDscription.Text = "... Coverting DBC data in to UniCode"
@@ -165,7 +165,7 @@ Partial Public Class Form1
                                     ' raises OverflowException, so the Overflow handler below is
                                     ' what ends the conversion. The second byte at 210 fails the
                                     ' same way when the file ends inside a pair.
-                                    One_byte = CByte(newStreamReader.ReadByte)
+                                    One_byte = CByte(dbcFileStream.ReadByte)
                                     If One_byte = 10 Then
                                         Exit Do
                                     ElseIf One_byte = 13 Then
@@ -176,9 +176,9 @@ Partial Public Class Form1
                                         aFileName &= Chr(One_byte)
                                     Else ' 2 byte data
                                         mydata(0) = One_byte
-                                        One_byte = newStreamReader.ReadByte
+                                        One_byte = dbcFileStream.ReadByte
                                         mydata(1) = One_byte
-                                        aFileName = aFileName & codePlg.GetString(mydata)
+                                        aFileName = aFileName & gbEncoding.GetString(mydata)
 
                                     End If
                                 Catch eofe As EndOfStreamException
@@ -198,7 +198,7 @@ Partial Public Class Form1
 
                         End While
 
-                        newStreamReader.Close()
+                        dbcFileStream.Close()
                         unicode_sw.Close()
 
 
@@ -254,7 +254,7 @@ Partial Public Class Form1
         Dim sig_value As Integer
         Dim flag As Boolean
         Dim msg_comment, signal_comment As String
-        Dim last_msg_name As String
+        Dim msg_id_text As String
         msg_name = ""
         signal_comment = ""
         msg_comment = ""
@@ -322,11 +322,11 @@ Partial Public Class Form1
                 ' Cycle time, CM_SG_ and VAL_ lookups are keyed by the decimal ID in msg_id.
                 cycle_time = Initialisation_Form.DBC_sGetCycleTime(msg_id)
                 If cycle_time = "" Then
-                    last_msg_name = msg_list(msg_list.Length - 1).CAN_ID
-                    If last_msg_name <> "0" Then
+                    msg_id_text = msg_list(msg_list.Length - 1).CAN_ID
+                    If msg_id_text <> "0" Then
                         ' The ID is padded to 10 columns so names line up in the warning list. For
                         ' example, ID "256" is followed by 7 spaces.
-                        signal_comment = "ID: " & last_msg_name & Space(10 - Len(last_msg_name)) & msg_list(msg_list.Length - 1).CAN_NAME & vbCrLf
+                        signal_comment = "ID: " & msg_id_text & Space(10 - Len(msg_id_text)) & msg_list(msg_list.Length - 1).CAN_NAME & vbCrLf
                         Form1_sNoCycleTimeID += signal_comment
                     End If
 

@@ -19,16 +19,16 @@ Partial Public Class Form1
         Dim tmp_signal As New New_Data_Module.CAN_SIGNAL
         Dim sh As New Kvaser.Kvadblib.Kvadblib.SignalHnd
         Dim scount As Integer
-        Dim bytecount, si_counter, dlc, totalBitSize As Integer
-        Dim al As Integer
+        Dim start_bit, si_counter, dlc, totalBitSize As Integer
+        Dim msg_dlc As Integer
         Dim SignEncode As Kvaser.Kvadblib.Kvadblib.SignalEncoding
-        Dim DefinedPhys As Double
-        Dim minPhys As Double
+        Dim factor As Double
+        Dim offset As Double
         scount = 0
-        bytecount = 0
+        start_bit = 0
         si_counter = 0
         dlc = 0
-        al = 0
+        msg_dlc = 0
         ' Motorola backward numbers bit k of byte b as 8 * (dlc - 1 - b) + k, from the end of this
         ' message's frame as Fill_DataGridView_DLC lays it out: with a dlc of 8, byte 0 holds 63..56.
         dbc_status = Kvaser.Kvadblib.Kvadblib.GetMsgDlc(mh, dlc)
@@ -49,8 +49,8 @@ Partial Public Class Form1
             dbc_status = Kvaser.Kvadblib.Kvadblib.GetSignalValueSize(sh, New_SIGNAL.CAN_SIGNAL_LSB, New_SIGNAL.CAN_SIGNAL_BITS)
             dbc_status = Kvaser.Kvadblib.Kvadblib.GetSignalEncoding(sh, SignEncode)
             ' The DLC is read again for each signal, and the last value read sets the bit range
-            ' below. A message with no signals leaves al at 0.
-            dbc_status = Kvaser.Kvadblib.Kvadblib.GetMsgDlc(mh, al) ' CAN3 format(DLC varietas length)
+            ' below. A message with no signals leaves msg_dlc at 0.
+            dbc_status = Kvaser.Kvadblib.Kvadblib.GetMsgDlc(mh, msg_dlc) ' CAN3 format(DLC varietas length)
             If SignEncode = Kvaser.Kvadblib.Kvadblib.SignalEncoding.Intel Then 'Intel type
                 Intel_Count = Intel_Count + 1
             ElseIf SignEncode = Kvaser.Kvadblib.Kvadblib.SignalEncoding.Motorola Then 'Motorola type
@@ -63,13 +63,13 @@ Partial Public Class Form1
                 Motorola_Count = Motorola_Count + 1
             End If
 
-            dbc_status = Kvaser.Kvadblib.Kvadblib.GetSignalValueScaling(sh, DefinedPhys, minPhys)
+            dbc_status = Kvaser.Kvadblib.Kvadblib.GetSignalValueScaling(sh, factor, offset)
             dbc_status = Kvaser.Kvadblib.Kvadblib.GetSignalUnit(sh, New_SIGNAL.CAN_SIGNAL_UNIT)
             ' Signals no wider than DefaultValueBitLen always become enumerations, whatever their
             ' scaling.
             If New_SIGNAL.CAN_SIGNAL_BITS <= DefaultValueBitLen Then
                 New_SIGNAL.CAN_SIGNAL_TYPE = "V"  'Enumeration type
-            ElseIf DefinedPhys = 1 And minPhys = 0 Then
+            ElseIf factor = 1 And offset = 0 Then
                 New_SIGNAL.CAN_SIGNAL_TYPE = "G"
                 New_SIGNAL.CAN_SIGNAL_Formula = "(D)"
             Else
@@ -78,8 +78,8 @@ Partial Public Class Form1
                 Dim Physadd As String
                 ' Decimal avoids exponent notation for small factors. Factor 0.1 with offset -40
                 ' gives "(D)*0.1-40", and factor 0.5 with offset 5 gives "(D)*0.5+5".
-                formula = "(D)*" & New Decimal(DefinedPhys).ToString
-                Physadd = Trim(minPhys.ToString)
+                formula = "(D)*" & New Decimal(factor).ToString
+                Physadd = Trim(offset.ToString)
                 If Val(Physadd) <> 0 Then
                     ' Negative offsets already carry their "-", so "+" is added only for positive
                     ' ones.
@@ -95,31 +95,31 @@ Partial Public Class Form1
             dbc_status = Kvaser.Kvadblib.Kvadblib.GetNextSignal(mh, sh)
         End While
         Tmp_Signal_List.Clear()
-        ' Highest bit index of the payload. DLC 8 gives 63. With al = 0 it is -1, both loops are
-        ' skipped and an empty list is returned.
-        totalBitSize = ((al) * 8) - 1
+        ' Highest bit index of the payload. DLC 8 gives 63. With msg_dlc = 0 it is -1, both loops
+        ' are skipped and an empty list is returned.
+        totalBitSize = ((msg_dlc) * 8) - 1
         ' Signals are emitted by ascending start bit. A signal whose start bit lies outside
         ' 0..totalBitSize is left out. Signals that share a start bit keep their read order.
         If iCAN3FormatType = CAN_Format_type.signal_Intel Or iCAN3FormatType = CAN_Format_type.signal_Motorola_forward Then
-            For bytecount = 0 To totalBitSize Step 1
+            For start_bit = 0 To totalBitSize Step 1
                 For scount = 0 To si_counter - 1 Step 1
                     tmp_signal = Signal_List(scount)
                     ' The pass is quadratic, so DoEvents keeps the form responsive on large
                     ' messages.
                     System.Windows.Forms.Application.DoEvents()
-                    If tmp_signal.CAN_SIGNAL_LSB = bytecount Then
+                    If tmp_signal.CAN_SIGNAL_LSB = start_bit Then
                         Tmp_Signal_List.Add(tmp_signal)
                     End If
                 Next
             Next
         Else
-            For bytecount = 0 To totalBitSize
+            For start_bit = 0 To totalBitSize
                 For scount = 0 To si_counter - 1
                     tmp_signal = Signal_List(scount)
                     System.Windows.Forms.Application.DoEvents()
                     ' Format types other than Intel and Motorola forward walk the bits in the order
                     ' given by BitFowardToBackward.
-                    If tmp_signal.CAN_SIGNAL_LSB = BitFowardToBackward(bytecount) Then
+                    If tmp_signal.CAN_SIGNAL_LSB = BitFowardToBackward(start_bit) Then
                         Tmp_Signal_List.Add(tmp_signal)
                     End If
                 Next
@@ -137,14 +137,14 @@ Partial Public Class Form1
         Dim str As String = ""
         Dim sReader As StreamReader = New StreamReader(filename)
         Dim delimStr As String()
-        Dim Tmp_delimStr As String
+        Dim val_line As String
         Dim tmpVal As Long
         Dim DList As String = ""
         Dim errMsg As String
         Do Until sReader.EndOfStream
             Dim temp As String = sReader.ReadLine()
             If temp.StartsWith("VAL_ ") Then
-                Tmp_delimStr = temp
+                val_line = temp
                 str = temp.Replace("VAL_ ", "")
                 delimStr = str.Split(New Char() {" "})
                 ' Val returns 0 for an ID that does not start with a number, so such lines are
@@ -171,7 +171,7 @@ Partial Public Class Form1
                         DList = DList.Replace(",", Chr(184))   ' Replace comma with chr(184), as comma might be used as list_description separater
                     End If
                     If DList = "Error" Then
-                        errMsg = "Error found in the following line:" & vbCrLf & vbCrLf & Tmp_delimStr & vbCrLf & vbCrLf
+                        errMsg = "Error found in the following line:" & vbCrLf & vbCrLf & val_line & vbCrLf & vbCrLf
                         errMsg = errMsg & "Operation aborted !"
                         MsgBox(errMsg, MsgBoxStyle.Critical, "Warning")
                         sReader.Close()

@@ -143,9 +143,9 @@ Partial Class Form1
         Me.BTN_REMOVE_Signal = New System.Windows.Forms.Button()
         Me.BTN_Insert_Signal = New System.Windows.Forms.Button()
         Me.NUD_Startup_Value = New System.Windows.Forms.NumericUpDown()
-        Me.NUD_Signal_Bit_Length = New System.Windows.Forms.TextBox()
-        Me.NUD_Signal_Start_Bit = New System.Windows.Forms.TextBox()
-        Me.NUD_Signal_Startup_Value = New System.Windows.Forms.TextBox()
+        Me.TB_Signal_Bit_Length = New System.Windows.Forms.TextBox()
+        Me.TB_Signal_Start_Bit = New System.Windows.Forms.TextBox()
+        Me.TB_Signal_Startup_Value = New System.Windows.Forms.TextBox()
         Me.CB_Signal_Type = New System.Windows.Forms.ComboBox()
         Me.TB_Signal_Name = New System.Windows.Forms.TextBox()
         Me.gbTypeS = New System.Windows.Forms.GroupBox()
@@ -428,9 +428,9 @@ Partial Class Form1
         Me.gbControlPanel.Controls.Add(Me.BTN_REMOVE_Signal)
         Me.gbControlPanel.Controls.Add(Me.BTN_Insert_Signal)
         Me.gbControlPanel.Controls.Add(Me.NUD_Startup_Value)
-        Me.gbControlPanel.Controls.Add(Me.NUD_Signal_Bit_Length)
-        Me.gbControlPanel.Controls.Add(Me.NUD_Signal_Start_Bit)
-        Me.gbControlPanel.Controls.Add(Me.NUD_Signal_Startup_Value)
+        Me.gbControlPanel.Controls.Add(Me.TB_Signal_Bit_Length)
+        Me.gbControlPanel.Controls.Add(Me.TB_Signal_Start_Bit)
+        Me.gbControlPanel.Controls.Add(Me.TB_Signal_Startup_Value)
         Me.gbControlPanel.Controls.Add(Me.CB_Signal_Type)
         Me.gbControlPanel.Controls.Add(Me.TB_Signal_Name)
         Me.gbControlPanel.Controls.Add(Me.gbTypeS)
@@ -1033,23 +1033,23 @@ Partial Class Form1
         Me.NUD_Startup_Value.Name = "NUD_Startup_Value"
         Me.NUD_Startup_Value.TabStop = false
         '
-        'NUD_Signal_Bit_Length
+        'TB_Signal_Bit_Length
         '
-        resources.ApplyResources(Me.NUD_Signal_Bit_Length, "NUD_Signal_Bit_Length")
-        Me.NUD_Signal_Bit_Length.Name = "NUD_Signal_Bit_Length"
-        Me.NUD_Signal_Bit_Length.TabStop = false
+        resources.ApplyResources(Me.TB_Signal_Bit_Length, "TB_Signal_Bit_Length")
+        Me.TB_Signal_Bit_Length.Name = "TB_Signal_Bit_Length"
+        Me.TB_Signal_Bit_Length.TabStop = false
         '
-        'NUD_Signal_Start_Bit
+        'TB_Signal_Start_Bit
         '
-        resources.ApplyResources(Me.NUD_Signal_Start_Bit, "NUD_Signal_Start_Bit")
-        Me.NUD_Signal_Start_Bit.Name = "NUD_Signal_Start_Bit"
-        Me.NUD_Signal_Start_Bit.TabStop = false
+        resources.ApplyResources(Me.TB_Signal_Start_Bit, "TB_Signal_Start_Bit")
+        Me.TB_Signal_Start_Bit.Name = "TB_Signal_Start_Bit"
+        Me.TB_Signal_Start_Bit.TabStop = false
         '
-        'NUD_Signal_Startup_Value
+        'TB_Signal_Startup_Value
         '
-        resources.ApplyResources(Me.NUD_Signal_Startup_Value, "NUD_Signal_Startup_Value")
-        Me.NUD_Signal_Startup_Value.Name = "NUD_Signal_Startup_Value"
-        Me.NUD_Signal_Startup_Value.TabStop = false
+        resources.ApplyResources(Me.TB_Signal_Startup_Value, "TB_Signal_Startup_Value")
+        Me.TB_Signal_Startup_Value.Name = "TB_Signal_Startup_Value"
+        Me.TB_Signal_Startup_Value.TabStop = false
         '
         'CB_Signal_Type
         '

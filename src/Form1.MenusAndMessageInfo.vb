@@ -16,7 +16,7 @@ Partial Public Class Form1
 
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
         Dim msgBoxReturnVal As System.Windows.Forms.DialogResult
-        Dim MyOpenFileDialog As New System.Windows.Forms.SaveFileDialog
+        Dim MySaveFileDialog As New System.Windows.Forms.SaveFileDialog
 
 
         ' The save prompt appears only once a database exists. Saving happens before the file
@@ -34,15 +34,15 @@ Partial Public Class Form1
 
         End If
 
-        MyOpenFileDialog.DefaultExt = "*.ini"
-        MyOpenFileDialog.Filter = "INI File (*.ini)|*.ini|All Files (*.*)|*.*"
-        MyOpenFileDialog.InitialDirectory = Me.fileOpenDirectory
-        MyOpenFileDialog.Title = "Create New CAN Message Parameter Data File"
+        MySaveFileDialog.DefaultExt = "*.ini"
+        MySaveFileDialog.Filter = "INI File (*.ini)|*.ini|All Files (*.*)|*.*"
+        MySaveFileDialog.InitialDirectory = Me.fileOpenDirectory
+        MySaveFileDialog.Title = "Create New CAN Message Parameter Data File"
 
         ' And evaluates both sides, so FileName is read even when the dialog is cancelled.
-        If MyOpenFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK _
-            And MyOpenFileDialog.FileName.Length > 0 Then
-            current_file_name = MyOpenFileDialog.FileName
+        If MySaveFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK _
+            And MySaveFileDialog.FileName.Length > 0 Then
+            current_file_name = MySaveFileDialog.FileName
 
             Dim myDataNotation As New CAN3_DataNotation
             ' Preselects the previously chosen notation when the dialog opens again.
@@ -114,19 +114,19 @@ Partial Public Class Form1
             Transmission_Info.Text = ""
         Else
             CAN_Message_Info.Text = ""
-            CAN_Message_Info.Text += "Name: " + CAN_DataBase.Item(index).CAN_NAME
+            CAN_Message_Info.Text += "Name: " + CAN_Database.Item(index).CAN_NAME
 
             If ID_IS_HEX.Checked = True Then
                 ' Hex gives digits without a prefix, for example 416 becomes "1A0", shown as "ID:
                 ' 0x1A0".
-                CAN_Message_Info.Text += vbNewLine + "ID: 0x" + Hex(CAN_DataBase.Item(index).CAN_ID)
+                CAN_Message_Info.Text += vbNewLine + "ID: 0x" + Hex(CAN_Database.Item(index).CAN_ID)
             Else
-                CAN_Message_Info.Text += vbNewLine + "ID: " + CAN_DataBase.Item(index).CAN_ID.ToString
+                CAN_Message_Info.Text += vbNewLine + "ID: " + CAN_Database.Item(index).CAN_ID.ToString
             End If
 
             ' Only the value &H4 marks an extended identifier. Every other value is shown as
             ' standard.
-            If CAN_DataBase.Item(index).CAN_EXTENSION = &H4 Then
+            If CAN_Database.Item(index).CAN_EXTENSION = &H4 Then
                 CAN_Message_Info.Text += "  Extended (29 Bits)"
             Else
                 CAN_Message_Info.Text += "  Standard (11 Bits)"
@@ -136,29 +136,29 @@ Partial Public Class Form1
 
 
             If ID_IS_HEX.Checked = True Then
-                CAN_Message_Info.Text += "DLC: " + "0x" + Hex(CAN_DataBase.Item(index).CAN_DLC) + " bytes"
+                CAN_Message_Info.Text += "DLC: " + "0x" + Hex(CAN_Database.Item(index).CAN_DLC) + " bytes"
 
                 Transmission_Info.Text = ""
                 ' The interval is always shown in decimal milliseconds, even when the hex option
                 ' is checked.
-                Transmission_Info.Text += "Interval: " + CAN_DataBase.Item(index).CAN_INTERVAL.ToString + " ms"
+                Transmission_Info.Text += "Interval: " + CAN_Database.Item(index).CAN_INTERVAL.ToString + " ms"
                 ' A true CAN_TYPE means periodic. Otherwise the message is event-driven and its
                 ' repeat count is shown.
-                If CAN_DataBase.Item(index).CAN_TYPE Then
+                If CAN_Database.Item(index).CAN_TYPE Then
                     Transmission_Info.Text += vbNewLine + "Type: Periodic"
                 Else
-                    Transmission_Info.Text += vbNewLine + "Type: Event - Repeat: 0x" + Hex(CAN_DataBase.Item(index).CAN_REPEAT)
+                    Transmission_Info.Text += vbNewLine + "Type: Event - Repeat: 0x" + Hex(CAN_Database.Item(index).CAN_REPEAT)
                 End If
             Else
 
-                CAN_Message_Info.Text += "DLC: " + CAN_DataBase.Item(index).CAN_DLC.ToString + " bytes"
+                CAN_Message_Info.Text += "DLC: " + CAN_Database.Item(index).CAN_DLC.ToString + " bytes"
 
                 Transmission_Info.Text = ""
-                Transmission_Info.Text += "Interval: " + CAN_DataBase.Item(index).CAN_INTERVAL.ToString + " ms"
-                If CAN_DataBase.Item(index).CAN_TYPE Then
+                Transmission_Info.Text += "Interval: " + CAN_Database.Item(index).CAN_INTERVAL.ToString + " ms"
+                If CAN_Database.Item(index).CAN_TYPE Then
                     Transmission_Info.Text += vbNewLine + "Type: Periodic"
                 Else
-                    Transmission_Info.Text += vbNewLine + "Type: Event - Repeat:" + CAN_DataBase.Item(index).CAN_REPEAT.ToString
+                    Transmission_Info.Text += vbNewLine + "Type: Event - Repeat:" + CAN_Database.Item(index).CAN_REPEAT.ToString
                 End If
 
             End If

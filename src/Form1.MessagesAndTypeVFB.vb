@@ -128,9 +128,9 @@ Exit_Loop:
         isInsert_Signal = True
 
         TB_Signal_Name.Text = ""
-        NUD_Signal_Start_Bit.Text = ""
-        NUD_Signal_Bit_Length.Text = ""
-        NUD_Signal_Startup_Value.Text = ""
+        TB_Signal_Start_Bit.Text = ""
+        TB_Signal_Bit_Length.Text = ""
+        TB_Signal_Startup_Value.Text = ""
 
         ' A value of -1 clears the type selection for the new signal.
         CB_Signal_Type.SelectedIndex = -1

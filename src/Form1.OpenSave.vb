@@ -141,8 +141,8 @@ Partial Public Class Form1
             ' run.
             FileOpen(1, current_file_name, OpenMode.Binary, OpenAccess.Read)
 
-            Dim s12 As String, byData1 As Byte, byData2 As Byte
-            s12 = ""
+            Dim strIdentifier As String, byData1 As Byte, byData2 As Byte
+            strIdentifier = ""
 
             ' The save routines write each character as two bytes, XORed with 123 and then 255;
             ' these reads undo the same keys on the first two bytes.
@@ -150,9 +150,9 @@ Partial Public Class Form1
             byData1 = byData1 Xor 123
             FileGet(1, byData2)
             byData2 = byData2 Xor 255
-            s12 = Chr(byData1) & Chr(byData2)
+            strIdentifier = Chr(byData1) & Chr(byData2)
 
-            If s12.ToUpper.Equals("WT") Then
+            If strIdentifier.ToUpper.Equals("WT") Then
                 'no unicode char detected
                 boIniFileUnicodeFormat = False
             Else
@@ -160,10 +160,10 @@ Partial Public Class Form1
                 FileClose(1) 'temporary close the file
                 boIniFileUnicodeFormat = True
                 'read 2 unicode char
-                s12 = ""
+                strIdentifier = ""
                 FileOpen(1, current_file_name, OpenMode.Binary, OpenAccess.Read)
-                s12 = s12 + Form1_sReadUnicodeChar()
-                s12 = s12 + Form1_sReadUnicodeChar()
+                strIdentifier = strIdentifier + Form1_sReadUnicodeChar()
+                strIdentifier = strIdentifier + Form1_sReadUnicodeChar()
             End If
 
             FileClose(1)
@@ -171,7 +171,7 @@ Partial Public Class Form1
             boFileRdOddChar = False
 
             data_module = Nothing
-            If s12.ToUpper.Equals("WT") Then 'Program Identifer Detected
+            If strIdentifier.ToUpper.Equals("WT") Then 'Program Identifer Detected
                 data_module = New New_Data_Module(openfiledialog.FileName, False)
                 If Not data_module.FileValidation Then
                     MessageBox.Show("Invalid Parameter (INI) file,", "Parameter (INI) File Validataion", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -292,7 +292,7 @@ Partial Public Class Form1
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
         'Only save if the file has been opened before..unless it is a new file!
         Dim strMsg As String
-        Dim result As Integer, I As Integer, s11 As String
+        Dim result As Integer, I As Integer, strFileName As String, strDebugFile As String
         Dim TEMPfileName As String = "CAN3Writer.tmp"
         Dim TEMPfileFullName As String
 
@@ -318,7 +318,7 @@ Partial Public Class Form1
 
             TEMPfileFullName = ""
             TEMPfileFullName = Mid$(current_file_name, 1, I) 'Store the temporary data in the same path as the file has been opened
-            s11 = Microsoft.VisualBasic.Right(current_file_name, Len(current_file_name) - I)
+            strFileName = Microsoft.VisualBasic.Right(current_file_name, Len(current_file_name) - I)
 
             If TEMPfileFullName = "" Then
                 'this may be not happen because full path will contain a drive letter!
@@ -328,8 +328,8 @@ Partial Public Class Form1
                 ' changed by saving. No goes to Save As, and Cancel aborts before anything is
                 ' written.
                 If Not boIniFileUnicodeFormat Then
-                    strMsg = "File : " + s11 + "  is an old version, Click <Yes> to continue or <No> to save in other file name" & vbCrLf & vbCrLf
-                    strMsg = strMsg & "文档: " + s11 + "  是旧格式，请按<Yes>继续或按<No>用新文档保存。" & vbCrLf & vbCrLf
+                    strMsg = "File : " + strFileName + "  is an old version, Click <Yes> to continue or <No> to save in other file name" & vbCrLf & vbCrLf
+                    strMsg = strMsg & "文档: " + strFileName + "  是旧格式，请按<Yes>继续或按<No>用新文档保存。" & vbCrLf & vbCrLf
                     result = MsgBox(strMsg, MsgBoxStyle.YesNoCancel, "Warning")
                     If result = MsgBoxResult.Cancel Then Exit Sub
                     If result = MsgBoxResult.No Then
@@ -349,13 +349,13 @@ Partial Public Class Form1
                     MkDir(TempDir)
                 End If
 
-                s11 = TempDir + "\CAN3Writer Ini-File Unicode.Debug"
+                strDebugFile = TempDir + "\CAN3Writer Ini-File Unicode.Debug"
 
                 If EncriptionDebug Then
-                    If File.Exists(s11) Then
-                        File.Delete(s11)
+                    If File.Exists(strDebugFile) Then
+                        File.Delete(strDebugFile)
                     End If
-                    FileOpen(2, s11, OpenMode.Binary, OpenAccess.Write, OpenShare.LockWrite, 1)
+                    FileOpen(2, strDebugFile, OpenMode.Binary, OpenAccess.Write, OpenShare.LockWrite, 1)
                 End If
                 ' Each character becomes two bytes, XORed with 123 and 255. These are the same
                 ' keys the Open check undoes.
@@ -445,18 +445,18 @@ Partial Public Class Form1
             Dim strData As String = Me.New_Generate_File()
 
             Dim bytArray(0 To 2) As Byte
-            Dim s11 As String
+            Dim strDebugFile As String
             If Not IO.Directory.Exists(TempDir) Then
                 MkDir(TempDir)
             End If
 
-            s11 = TempDir + "\CAN3Writer Ini-File Unicode.Debug"
+            strDebugFile = TempDir + "\CAN3Writer Ini-File Unicode.Debug"
 
             If EncriptionDebug Then
-                If File.Exists(s11) Then
-                    File.Delete(s11)
+                If File.Exists(strDebugFile) Then
+                    File.Delete(strDebugFile)
                 End If
-                FileOpen(2, s11, OpenMode.Binary, OpenAccess.Write, OpenShare.LockWrite, 1)
+                FileOpen(2, strDebugFile, OpenMode.Binary, OpenAccess.Write, OpenShare.LockWrite, 1)
             End If
             Dim intPos As Integer
             Dim strChar As String

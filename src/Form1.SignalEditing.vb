@@ -202,34 +202,34 @@ Partial Public Class Form1
         Select Case e.KeyCode
             Case Keys.Enter ' Enable move to next subItem
                 next_subItem_edit = True
-                Dim mea As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 1, TB_Signal_Name.Text, False)
-                List_CAN_Signal_End_Editing(sender, mea)
+                Dim end_editing_args As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 1, TB_Signal_Name.Text, False)
+                List_CAN_Signal_End_Editing(sender, end_editing_args)
                 ' Lets queued window messages run before the next editor is opened on the same
                 ' row.
                 Application.DoEvents()
                 next_subItem_edit = False
-                List_CAN_Signal.StartEditing(NUD_Signal_Start_Bit, List_CAN_Signal.Items(current_signal_index), 2)
+                List_CAN_Signal.StartEditing(TB_Signal_Start_Bit, List_CAN_Signal.Items(current_signal_index), 2)
         End Select
     End Sub
-    Private Sub NUD_Signal_Start_Bit_TextChanged(sender As Object, e As EventArgs) Handles NUD_Signal_Start_Bit.TextChanged
-        NUD_Signal_Start_Bit.BackColor = Color.FromArgb(224, 224, 224)
+    Private Sub TB_Signal_Start_Bit_TextChanged(sender As Object, e As EventArgs) Handles TB_Signal_Start_Bit.TextChanged
+        TB_Signal_Start_Bit.BackColor = Color.FromArgb(224, 224, 224)
         Dim numericValue As Long
-        If HEX_DEC_CHECK(NUD_Signal_Start_Bit.Text, numericValue) Then
+        If HEX_DEC_CHECK(TB_Signal_Start_Bit.Text, numericValue) Then
             Dim LSB_Value As Integer = numericValue
             ' An unknown notation falls back to the MFLSB rollout.
-            Dim arri() As Integer = MFLSB_Bits_Rollout
+            Dim bits_rollout() As Integer = MFLSB_Bits_Rollout
             Select Case data_notation
                 Case "MN_FLSB"
-                    arri = MFLSB_Bits_Rollout
+                    bits_rollout = MFLSB_Bits_Rollout
                 Case "MN_BLSB"
-                    arri = MBLSB_Bits_Rollout
+                    bits_rollout = MBLSB_Bits_Rollout
                 Case "IN_FLSB"
-                    arri = IBLSB_Bits_Rollout
+                    bits_rollout = IBLSB_Bits_Rollout
             End Select
             ' A start bit is valid only if it appears in the bit rollout of the chosen notation
             ' and lies inside the message. For example, a DLC of 8 allows 0 to 63.
-            If (Array.IndexOf(arri, LSB_Value) >= 0) And (LSB_Value <= CAN_Database(current_can_index).CAN_DLC * 8 - 1) Then	'IF the new value is a valid value, don't change the background color
-                NUD_Signal_Start_Bit.BackColor = Color.FromArgb(224, 224, 224)
+            If (Array.IndexOf(bits_rollout, LSB_Value) >= 0) And (LSB_Value <= CAN_Database(current_can_index).CAN_DLC * 8 - 1) Then	'IF the new value is a valid value, don't change the background color
+                TB_Signal_Start_Bit.BackColor = Color.FromArgb(224, 224, 224)
             Else
                 MessageBox.Show("Please provide start bit position value between 0 to " + (CAN_Database(current_can_index).CAN_DLC * 8 - 1).ToString,
                             "Invalid Start Bit Position", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -237,41 +237,41 @@ Partial Public Class Form1
         Else
             ' A bare "0x" is left uncolored and unreported so the user can keep typing a hex
             ' value.
-            If NUD_Signal_Start_Bit.Text.ToUpper.Equals("0X") Then Exit Sub
+            If TB_Signal_Start_Bit.Text.ToUpper.Equals("0X") Then Exit Sub
             MessageBox.Show("Please provide integer value or hexdecimal value with ""0X"" or ""h"" notation",
                             "Invalid Numeric Value", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            NUD_Signal_Start_Bit.BackColor = Color.Yellow
+            TB_Signal_Start_Bit.BackColor = Color.Yellow
         End If
     End Sub
 
-    Private Sub NUD_Signal_Start_Bit_KeyDown(sender As Object, e As KeyEventArgs) Handles NUD_Signal_Start_Bit.KeyDown
+    Private Sub TB_Signal_Start_Bit_KeyDown(sender As Object, e As KeyEventArgs) Handles TB_Signal_Start_Bit.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter ' Enable move to next subItem
                 next_subItem_edit = True
-                Dim mea As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 2, NUD_Signal_Start_Bit.Text, False)
-                List_CAN_Signal_End_Editing(sender, mea)
+                Dim end_editing_args As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 2, TB_Signal_Start_Bit.Text, False)
+                List_CAN_Signal_End_Editing(sender, end_editing_args)
                 Application.DoEvents()
                 next_subItem_edit = False
-                List_CAN_Signal.StartEditing(NUD_Signal_Bit_Length, List_CAN_Signal.Items(current_signal_index), 3)
+                List_CAN_Signal.StartEditing(TB_Signal_Bit_Length, List_CAN_Signal.Items(current_signal_index), 3)
         End Select
     End Sub
-    Private Sub NUD_Signal_Bit_Length_TextChanged(sender As Object, e As EventArgs) Handles NUD_Signal_Bit_Length.TextChanged
-        NUD_Signal_Bit_Length.BackColor = Color.FromArgb(224, 224, 224)
+    Private Sub TB_Signal_Bit_Length_TextChanged(sender As Object, e As EventArgs) Handles TB_Signal_Bit_Length.TextChanged
+        TB_Signal_Bit_Length.BackColor = Color.FromArgb(224, 224, 224)
         Dim numericValue As Long
-        If HEX_DEC_CHECK(NUD_Signal_Bit_Length.Text, numericValue) Then
+        If HEX_DEC_CHECK(TB_Signal_Bit_Length.Text, numericValue) Then
             Dim SignalBitLength As Long = numericValue
             Dim LSBindex As Integer
-            Dim arri() As Integer
+            Dim bits_rollout() As Integer
             Select Case data_notation
                 Case "MN_FLSB"
-                    arri = MFLSB_Bits_Rollout
+                    bits_rollout = MFLSB_Bits_Rollout
                     ' LSBindex counts how many bits are available from the start bit in layout
                     ' order. The bit length may be at most LSBindex + 1.
-                    LSBindex = Array.IndexOf(arri, current_signal.CAN_SIGNAL_LSB)
+                    LSBindex = Array.IndexOf(bits_rollout, current_signal.CAN_SIGNAL_LSB)
 
                 Case "MN_BLSB"
-                    arri = IBLSB_Bits_Rollout	' backward build in reverse will find the last index of the signal value
-                    LSBindex = Array.IndexOf(arri, current_signal.CAN_SIGNAL_LSB)
+                    bits_rollout = IBLSB_Bits_Rollout	' backward build in reverse will find the last index of the signal value
+                    LSBindex = Array.IndexOf(bits_rollout, current_signal.CAN_SIGNAL_LSB)
 
                     ' The IBLSB rollout is searched from its front, so the found position is
                     ' mirrored to count from the other end. For example, with a DLC of 8 and a
@@ -279,8 +279,8 @@ Partial Public Class Form1
                     LSBindex = 8 * CAN_Database(current_can_index).CAN_DLC - 1 - LSBindex
 
                 Case "IN_FLSB"
-                    arri = IBLSB_Bits_Rollout	' In intel type forward build also the last correct index will found first
-                    LSBindex = Array.IndexOf(arri, current_signal.CAN_SIGNAL_LSB)
+                    bits_rollout = IBLSB_Bits_Rollout	' In intel type forward build also the last correct index will found first
+                    LSBindex = Array.IndexOf(bits_rollout, current_signal.CAN_SIGNAL_LSB)
 
                     LSBindex = 8 * CAN_Database(current_can_index).CAN_DLC - 1 - LSBindex
             End Select
@@ -293,42 +293,42 @@ Partial Public Class Form1
                 If current_signal.CAN_SIGNAL_TYPE.Equals("V") And SignalBitLength > 8 Then
                     MessageBox.Show("Maximum bit length of for data type ""V"" is 8",
                                      "Bit Length out of range for V Type Value", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    NUD_Signal_Bit_Length.BackColor = Color.Yellow
+                    TB_Signal_Bit_Length.BackColor = Color.Yellow
                 Else
                     If SignalBitLength > LSBindex + 1 Then
                         MessageBox.Show("Please provide bit length between 1 to " + (LSBindex + 1).ToString,
                                         "Bit length out of range", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        NUD_Signal_Bit_Length.BackColor = Color.Yellow
+                        TB_Signal_Bit_Length.BackColor = Color.Yellow
                     Else
-                        NUD_Signal_Bit_Length.BackColor = Color.FromArgb(224, 224, 224)
+                        TB_Signal_Bit_Length.BackColor = Color.FromArgb(224, 224, 224)
                         ' The grid is refreshed only for a bit length that passes both checks.
                         Update_DataGridBox()
                     End If
                 End If
             End If
         Else
-            If NUD_Signal_Bit_Length.Text.ToUpper.Equals("0X") Then Exit Sub
+            If TB_Signal_Bit_Length.Text.ToUpper.Equals("0X") Then Exit Sub
             MessageBox.Show("Please provide integer value or hexdecimal value with ""0X"" or ""h"" notation",
                             "Invalid Numeric Value", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            NUD_Signal_Bit_Length.BackColor = Color.Yellow
+            TB_Signal_Bit_Length.BackColor = Color.Yellow
         End If
 
     End Sub
-    Private Sub NUD_Signal_Bit_Length_KeyDown(sender As Object, e As KeyEventArgs) Handles NUD_Signal_Bit_Length.KeyDown
+    Private Sub TB_Signal_Bit_Length_KeyDown(sender As Object, e As KeyEventArgs) Handles TB_Signal_Bit_Length.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter ' Enable move to next subItem
                 next_subItem_edit = True
-                Dim mea As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 3, NUD_Signal_Bit_Length.Text, False)
-                List_CAN_Signal_End_Editing(sender, mea)
+                Dim end_editing_args As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 3, TB_Signal_Bit_Length.Text, False)
+                List_CAN_Signal_End_Editing(sender, end_editing_args)
                 Application.DoEvents()
                 next_subItem_edit = False
-                List_CAN_Signal.StartEditing(NUD_Signal_Startup_Value, List_CAN_Signal.Items(current_signal_index), 4)
+                List_CAN_Signal.StartEditing(TB_Signal_Startup_Value, List_CAN_Signal.Items(current_signal_index), 4)
         End Select
     End Sub
-    Private Sub NUD_Signal_Startup_Value_TextChanged(sender As Object, e As EventArgs) Handles NUD_Signal_Startup_Value.TextChanged
-        NUD_Signal_Startup_Value.BackColor = Color.FromArgb(224, 224, 224)
+    Private Sub TB_Signal_Startup_Value_TextChanged(sender As Object, e As EventArgs) Handles TB_Signal_Startup_Value.TextChanged
+        TB_Signal_Startup_Value.BackColor = Color.FromArgb(224, 224, 224)
         Dim numericValue As Long
-        If HEX_DEC_CHECK(NUD_Signal_Startup_Value.Text, numericValue) Then
+        If HEX_DEC_CHECK(TB_Signal_Startup_Value.Text, numericValue) Then
             Dim SignalStartupValue As Long = numericValue
 
             ' The limit is the largest unsigned value that fits in the signal's stored bit length,
@@ -339,24 +339,24 @@ Partial Public Class Form1
             If SignalStartupValue > max_Signal_Startup_Value Then
                 MessageBox.Show("Please provide a startup value between 0 and " + max_Signal_Startup_Value.ToString,
                                 "Startup value out of range", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                NUD_Signal_Startup_Value.BackColor = Color.Yellow
+                TB_Signal_Startup_Value.BackColor = Color.Yellow
             Else
-                NUD_Signal_Startup_Value.BackColor = Color.FromArgb(224, 224, 224)
+                TB_Signal_Startup_Value.BackColor = Color.FromArgb(224, 224, 224)
             End If
         Else
-            If NUD_Signal_Startup_Value.Text.ToUpper.Equals("0X") Then Exit Sub
+            If TB_Signal_Startup_Value.Text.ToUpper.Equals("0X") Then Exit Sub
             MessageBox.Show("Please provide integer value or hexdecimal value with ""0X"" or ""h"" notation",
                             "Invalid Numeric Value", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            NUD_Signal_Startup_Value.BackColor = Color.Yellow
+            TB_Signal_Startup_Value.BackColor = Color.Yellow
         End If
 
     End Sub
-    Private Sub NUD_Signal_Startup_Value_KeyDown(sender As Object, e As KeyEventArgs) Handles NUD_Signal_Startup_Value.KeyDown
+    Private Sub TB_Signal_Startup_Value_KeyDown(sender As Object, e As KeyEventArgs) Handles TB_Signal_Startup_Value.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter ' Enable move to next subItem
                 next_subItem_edit = True
-                Dim mea As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 4, NUD_Signal_Startup_Value.Text, False)
-                List_CAN_Signal_End_Editing(sender, mea)
+                Dim end_editing_args As New SubItemEndEditingEventArgs(List_CAN_Signal.Items(current_signal_index), 4, TB_Signal_Startup_Value.Text, False)
+                List_CAN_Signal_End_Editing(sender, end_editing_args)
                 Application.DoEvents()
                 next_subItem_edit = False
                 List_CAN_Signal.StartEditing(CB_Signal_Type, List_CAN_Signal.Items(current_signal_index), 5)

@@ -83,18 +83,18 @@ Partial Public Class Form1
         List_CAN_Signal.ListViewItemSorter = New clsListviewSorter(e.Column, sort_order)
         ' Sort.
         List_CAN_Signal.Sort()
-        Dim message_list As New ArrayList
+        Dim signal_list As New ArrayList
         For i As Integer = 0 To List_CAN_Signal.Items.Count - 1
             ' Column 0 still holds each row's old position in CAN_SIGNALS, so reading it in the
             ' new row order rebuilds the signal list in sorted order. The column is then
             ' renumbered so that list row i and CAN_SIGNALS(i) stay the same signal.
-            message_list.Add(Me.CAN_Database.Item(current_can_index).CAN_SIGNALS(Convert.ToInt32(List_CAN_Signal.Items(i).SubItems(0).Text)))
+            signal_list.Add(Me.CAN_Database.Item(current_can_index).CAN_SIGNALS(Convert.ToInt32(List_CAN_Signal.Items(i).SubItems(0).Text)))
             List_CAN_Signal.Items(i).SubItems(0).Text = i.ToString
         Next i
         ' The copy is written back only after every row has been read. Writing in place during the
         ' first loop would overwrite entries whose old positions are still to be read.
-        For j As Integer = 0 To message_list.Count - 1
-            Me.CAN_Database.Item(current_can_index).CAN_SIGNALS(j) = message_list(j)
+        For j As Integer = 0 To signal_list.Count - 1
+            Me.CAN_Database.Item(current_can_index).CAN_SIGNALS(j) = signal_list(j)
         Next j
         ' The sorter is cleared so the rows added on the next message load keep database order
         ' instead of being sorted as they are inserted.
@@ -251,13 +251,13 @@ Partial Public Class Form1
                 Me.List_CAN_Signal.StartEditing(TB_Signal_Name, e.Item, e.SubItem)
             Case 2
                 'Start editing LSB
-                Me.List_CAN_Signal.StartEditing(NUD_Signal_Start_Bit, e.Item, e.SubItem)
+                Me.List_CAN_Signal.StartEditing(TB_Signal_Start_Bit, e.Item, e.SubItem)
             Case 3
                 'Start editing BITS
-                Me.List_CAN_Signal.StartEditing(NUD_Signal_Bit_Length, e.Item, e.SubItem)
+                Me.List_CAN_Signal.StartEditing(TB_Signal_Bit_Length, e.Item, e.SubItem)
             Case 4
                 'Start editing StartUP values
-                Me.List_CAN_Signal.StartEditing(NUD_Signal_Startup_Value, e.Item, e.SubItem)
+                Me.List_CAN_Signal.StartEditing(TB_Signal_Startup_Value, e.Item, e.SubItem)
             Case 5
                 'Start editing Type
                 Me.List_CAN_Signal.StartEditing(CB_Signal_Type, e.Item, e.SubItem)

@@ -412,7 +412,7 @@ Public Class Initialisation_Form
         Dim sTemp As String
         Dim bHigh As Byte
         Dim bLow As Byte
-        Dim z As System.Text.UnicodeEncoding = New System.Text.UnicodeEncoding()
+        Dim uniEncoding As System.Text.UnicodeEncoding = New System.Text.UnicodeEncoding()
         Dim s As String
         Dim idx1 As Integer
 
@@ -432,7 +432,7 @@ Public Class Initialisation_Form
                 FileGet(1, bHigh)
                 bVal(0) = bLow
                 bVal(1) = bHigh
-                sTemp = z.GetString(bVal)
+                sTemp = uniEncoding.GetString(bVal)
 
                 s &= sTemp
 
@@ -444,7 +444,7 @@ Public Class Initialisation_Form
                                 FileGet(1, bHigh)
                                 bVal(0) = bLow
                                 bVal(1) = bHigh
-                                sTemp = z.GetString(bVal)
+                                sTemp = uniEncoding.GetString(bVal)
                                 s &= sTemp
                                 If sTemp = ";" Then Exit While
                             End While
@@ -549,7 +549,7 @@ Public Class Initialisation_Form
         Dim sTemp As String
         Dim bHigh As Byte
         Dim bLow As Byte
-        Dim z As System.Text.UnicodeEncoding = New System.Text.UnicodeEncoding()
+        Dim uniEncoding As System.Text.UnicodeEncoding = New System.Text.UnicodeEncoding()
         Dim s As String
         Dim idx1 As Integer
 
@@ -571,7 +571,7 @@ Public Class Initialisation_Form
                 FileGet(1, bHigh)
                 bVal(0) = bLow
                 bVal(1) = bHigh
-                sTemp = z.GetString(bVal)
+                sTemp = uniEncoding.GetString(bVal)
 
                 s &= sTemp
 

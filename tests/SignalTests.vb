@@ -23,13 +23,13 @@ Public Class SignalTests
         form.TB_Signal_Name.Text = "Lever"
         Program.Press(form.TB_Signal_Name, Keys.Enter)
         Assert.AreEqual("Lever", Program.Signal(form, 0, 0).CAN_SIGNAL_NAME)
-        Assert.That(form.NUD_Signal_Start_Bit.Visible)
-        form.NUD_Signal_Start_Bit.Text = "2"
-        Program.Press(form.NUD_Signal_Start_Bit, Keys.Enter)
-        form.NUD_Signal_Bit_Length.Text = "3"
-        Program.Press(form.NUD_Signal_Bit_Length, Keys.Enter)
-        form.NUD_Signal_Startup_Value.Text = "0x5"
-        Program.Press(form.NUD_Signal_Startup_Value, Keys.Enter)
+        Assert.That(form.TB_Signal_Start_Bit.Visible)
+        form.TB_Signal_Start_Bit.Text = "2"
+        Program.Press(form.TB_Signal_Start_Bit, Keys.Enter)
+        form.TB_Signal_Bit_Length.Text = "3"
+        Program.Press(form.TB_Signal_Bit_Length, Keys.Enter)
+        form.TB_Signal_Startup_Value.Text = "0x5"
+        Program.Press(form.TB_Signal_Startup_Value, Keys.Enter)
         Assert.That(form.CB_Signal_Type.Visible)
         form.CB_Signal_Type.SelectedIndex = 1
         Program.Press(form.CB_Signal_Type, Keys.Enter)
@@ -61,10 +61,10 @@ Public Class SignalTests
         form.BTN_Insert_Signal.PerformClick()
         form.TB_Signal_Name.Text = "Rpm"
         Program.Press(form.TB_Signal_Name, Keys.Enter)
-        form.NUD_Signal_Start_Bit.Text = "24"
-        Program.Press(form.NUD_Signal_Start_Bit, Keys.Enter)
-        form.NUD_Signal_Bit_Length.Text = "16"
-        Program.Press(form.NUD_Signal_Bit_Length, Keys.Escape)
+        form.TB_Signal_Start_Bit.Text = "24"
+        Program.Press(form.TB_Signal_Start_Bit, Keys.Enter)
+        form.TB_Signal_Bit_Length.Text = "16"
+        Program.Press(form.TB_Signal_Bit_Length, Keys.Escape)
         Assert.AreEqual({"Rpm", "24", "0"}, Cells(form, 2).Take(3).ToArray(), "Esc keeps the cell as it was")
     End Sub
 
@@ -74,12 +74,12 @@ Public Class SignalTests
         Dim form = OpenMessage("MN_FLSB", "256,Speed,8,16,0,F,(D),,{}")
         Dialogs.Answer(Dialogs.Click("OK"), Dialogs.Click("OK"), Dialogs.Click("OK"))
         Program.ClickCell(form.List_CAN_Signal, 0, 3)
-        form.NUD_Signal_Bit_Length.Text = "16"
-        form.NUD_Signal_Bit_Length.Text = "17"
+        form.TB_Signal_Bit_Length.Text = "16"
+        form.TB_Signal_Bit_Length.Text = "17"
         Program.ClickCell(form.List_CAN_Signal, 0, 2)
-        form.NUD_Signal_Start_Bit.Text = "63"
-        form.NUD_Signal_Start_Bit.Text = "64"
-        form.NUD_Signal_Start_Bit.Text = "6x"
+        form.TB_Signal_Start_Bit.Text = "63"
+        form.TB_Signal_Start_Bit.Text = "64"
+        form.TB_Signal_Start_Bit.Text = "6x"
         Assert.AreEqual({"Bit length out of range", "Invalid Start Bit Position", "Invalid Numeric Value"}, Dialogs.Seen.Skip(2).ToArray())
 
         ' Intel and Motorola backward: from LSB 60 a signal grows through bits 60..63: at most 4 bits.
@@ -87,8 +87,8 @@ Public Class SignalTests
             form = OpenMessage(notation, "256,Speed,60,4,0,F,(D),,{}")
             Dialogs.Answer(Dialogs.Click("OK"))
             Program.ClickCell(form.List_CAN_Signal, 0, 3)
-            form.NUD_Signal_Bit_Length.Text = "4"
-            form.NUD_Signal_Bit_Length.Text = "5"
+            form.TB_Signal_Bit_Length.Text = "4"
+            form.TB_Signal_Bit_Length.Text = "5"
             Assert.AreEqual({"Bit length out of range"}, Dialogs.Seen.Skip(2).ToArray(), notation)
         Next
     End Sub
