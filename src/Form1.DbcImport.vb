@@ -38,12 +38,12 @@ Partial Public Class Form1
 
         dlgOpenFile = New OpenFileDialog
 
-        ' 20140520 - Don't display MaP_Script_Generator form when try to < Open DBC File To Convert >
+        ' Don't display MaP_Script_Generator form when try to < Open DBC File To Convert >
 
         Initialisation_Form.DialogResult = DialogResult.Cancel
         Application.DoEvents()
 
-        '<I6> Next CHECK to see if last directory exist?
+        ' Next CHECK to see if last directory exist?
 
 
         If IO.File.Exists(FileOpendbcFN) Then
@@ -79,10 +79,10 @@ Partial Public Class Form1
             Else
 
 
-                '<I6> Next write in the last directory if valid
-                fileOpenDBCDirectory = dlgOpenFile.FileName.Substring(0, dlgOpenFile.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar)) '<D3.9> Added
+                ' Next write in the last directory if valid
+                fileOpenDBCDirectory = dlgOpenFile.FileName.Substring(0, dlgOpenFile.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 ' The chosen folder is saved as the only line of FileOpendbcFN, and the next call
-                ' reads it back at 96 as the dialog start folder.
+                ' reads it back as the dialog start folder.
                 Srcfs = New FileStream(FileOpendbcFN, IO.FileMode.Create) ' Open file as write
                 sw = New StreamWriter(Srcfs) ' create a streamwriter 
                 sw.Write(fileOpenDBCDirectory)
@@ -91,7 +91,7 @@ Partial Public Class Form1
 
                 If result = Windows.Forms.DialogResult.OK Then
 
-                    Intel_Count = 0 '<F1>
+                    Intel_Count = 0
                     Motorola_Count = 0
 
                     SigFileName = dlgOpenFile.FileName
@@ -140,7 +140,7 @@ Partial Public Class Form1
                         Dim cont As Boolean
                         Dim One_byte As Byte
 
-                        ' <A:sPI6> - 20170510 - Prepare to convert from dbc to UniCode dbc
+                        ' Prepare to convert from dbc to UniCode dbc
                         x = dbc_file_name.LastIndexOf(".")
                         aFileName = Mid(dbc_file_name, 1, x)
                         Dim dbc_unicode As String = aFileName & ".unidbc"
@@ -163,8 +163,8 @@ Partial Public Class Form1
                                 Try
                                     ' FileStream.ReadByte returns -1 at end of file, and CByte(-1)
                                     ' raises OverflowException, so the Overflow handler below is
-                                    ' what ends the conversion. The second byte at 210 fails the
-                                    ' same way when the file ends inside a pair.
+                                    ' what ends the conversion. The second byte of a pair fails
+                                    ' the same way when the file ends inside it.
                                     One_byte = CByte(dbcFileStream.ReadByte)
                                     If One_byte = 10 Then
                                         Exit Do
@@ -271,7 +271,7 @@ Partial Public Class Form1
             System.IO.File.Delete(destFn)
         End If
 
-        ' The database is read from a copy in TempDir. The copy is removed at 588 on the
+        ' The database is read from a copy in TempDir. The copy is removed at the end on the
         ' successful path.
         FileCopy(srcFn, destFn)
 
@@ -290,7 +290,7 @@ Partial Public Class Form1
         While (dbc_status = Kvadblib.Status.OK)
             dbc_status = Kvadblib.GetMsgId(msg_handle, msg_id, msg_flag)
             ' Keeps only the 29 identifier bits. This holds the decimal ID to at most 9 digits, so
-            ' Space(10 - Len) at 344 never gets a negative count, and it keeps IDs comparable with
+            ' Space(10 - Len) below never gets a negative count, and it keeps IDs comparable with
             ' dbc_values canid.
             msg_id = msg_id And 536870911 ' 536870911 = 0x1FFFFFFF (29-bits set)
             dbc_status = Kvadblib.GetMsgDlc(msg_handle, msg_dlc)
@@ -298,7 +298,8 @@ Partial Public Class Form1
             flag = True
 
             ' A message whose masked ID and DLC are both zero is not added. Only the Else branch
-            ' below advances msg_handle for it, while kept messages advance at 415.
+            ' below advances msg_handle for it, while kept messages advance once their signals
+            ' are read.
             If msg_id = 0 And msg_dlc = 0 Then
                 flag = False
             End If
@@ -314,7 +315,7 @@ Partial Public Class Form1
                 msg_list(msg_list.Length - 1).CAN_TYPE = True
 
                 ' *******************************************************************************
-                ' <F1> - With new dbc file loading flow, Check for Period/NrOfRepeat/SendType
+                ' With new dbc file loading flow, Check for Period/NrOfRepeat/SendType
                 ' *******************************************************************************
 
                 msg_list(msg_list.Length - 1).CAN_INTERVAL = 100
@@ -571,7 +572,7 @@ Partial Public Class Form1
         ' The list boxes below are filled from this ArrayList, one entry per kept message.
         CAN_Database = New ArrayList(msg_list)
 
-        TB_Project_Title.Text = srcFn.Substring(srcFn.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1) '<D3.8>
+        TB_Project_Title.Text = srcFn.Substring(srcFn.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         ' For load args
         Select Case iCAN3FormatType
             ' Any other format type leaves data_notation, the label and the grid unchanged.

@@ -70,7 +70,6 @@ Partial Public Class Form1
 
             For sig = 0 To CAN_Database(msg).CAN_SIGNALS.Count - 1
                 sname = CAN_Database(msg).CAN_SIGNALS(sig).CAN_SIGNAL_NAME
-                ' Added 20140124
                 If InStr(sname, ",") <> 0 Then
                     sname = sname.Replace(",", Chr(184))
                 End If

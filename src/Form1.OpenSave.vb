@@ -179,7 +179,7 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
-                ' Old-version files skip the syntax check at 223, because this is an ElseIf chain.
+                ' Old-version files skip the syntax check below, because this is an ElseIf chain.
                 If Not data_module.VersionValidation Then
                     If MessageBox.Show("Old Version (INI) file Detected," + vbCrLf + "Press ""Yes"" to convert it into latest version", "Parameter (INI) File Version Validataion", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
                         Call Open_Previous_File(openfiledialog.FileName)
