@@ -348,22 +348,12 @@ Partial Public Class Form1
         System.Windows.Forms.Application.DoEvents()
     End Sub
     Private Function AscToHanziStr(ByVal InStr As String) As String
-        Dim TmpStr, TmpStr1 As String
         Dim AscChr() As Byte
-        Dim unicodeBytes() As Byte
-        Dim AscString As System.Text.ASCIIEncoding
         Dim UniString As System.Text.UnicodeEncoding
-        Dim unicode As New System.Text.UnicodeEncoding
-        AscString = New System.Text.ASCIIEncoding
         UniString = New System.Text.UnicodeEncoding
         ' Convert the string into a byte array.
-        Dim unicodeString As String = InStr
-        unicodeBytes = unicode.GetBytes(unicodeString)
-        TmpStr1 = InStr
-        AscChr = System.Text.Encoding.GetEncoding(20000).GetBytes(TmpStr1)
-        TmpStr = ""
-        TmpStr = UniString.GetString(AscChr)
-        Return TmpStr
+        AscChr = System.Text.Encoding.GetEncoding(20000).GetBytes(InStr)
+        Return UniString.GetString(AscChr)
     End Function
 
     Public Sub TextToUnicode(ByRef abUnicodeData() As Byte, ByVal T As String)
