@@ -61,7 +61,7 @@ Public Class New_Data_Module
         If (isPrevious) Then
             Previous_InitializeComponent()
         Else
-            New_IC()
+            New_InitializeComponent()
         End If
     End Sub
 
@@ -69,7 +69,7 @@ Public Class New_Data_Module
     ''' Reads the encoded format through file number 1, building characters into lines.
     ''' Database_Ready here depends only on the syntax error count, not on FileValidation.
     ''' </summary>
-    Public Sub New_IC()
+    Public Sub New_InitializeComponent()
         CAN_Database = New ArrayList
 
         'Open A Binary File
@@ -493,7 +493,8 @@ Public Class New_Data_Module
     ''' <summary>
     ''' Reads the older text format line by line. syntaxError collects 1-based line numbers here,
     ''' whereas the encoded reader collects line text. Database_Ready needs both FileValidation and
-    ''' no syntax errors. This reader also fills each message's signal table, which New_IC does not.
+    ''' no syntax errors. This reader also fills each message's signal table, which
+    ''' New_InitializeComponent does not.
     ''' </summary>
     Public Sub Previous_InitializeComponent()
         CAN_Database = New ArrayList
