@@ -44,7 +44,7 @@ Public Class Duplicate_CAN_ID_Messagebox
 
         Dim id As Long
         ' If the text does not parse, id stays 0 and no range warning appears.
-        Dim canid_is_hex As Boolean = Form1.HEX_DEC_CHECK(TB_CAN_ID.Text, id)
+        Form1.HEX_DEC_CHECK(TB_CAN_ID.Text, id)
         If CB_Extended.Checked = True Then
 
 

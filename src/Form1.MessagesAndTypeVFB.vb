@@ -142,16 +142,16 @@ Exit_Loop:
         Dim SignalIdx As Integer = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS.Add(Temp_Signal)
 
         ' Add new ListViewItem = List_CAN_Signal
-        Dim temp(6) As String
-        temp(0) = SignalIdx.ToString
-        temp(1) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_NAME
-        temp(2) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_LSB.ToString
-        temp(3) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_BITS.ToString
-        temp(4) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_STARTUP_VALUE.ToString
-        temp(5) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_TYPE
+        Dim row(6) As String
+        row(0) = SignalIdx.ToString
+        row(1) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_NAME
+        row(2) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_LSB.ToString
+        row(3) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_BITS.ToString
+        row(4) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_STARTUP_VALUE.ToString
+        row(5) = CAN_Database(List_CAN_Message.SelectedIndex).CAN_SIGNALS(SignalIdx).CAN_SIGNAL_TYPE
         ' A new signal has no type yet, so the blank panel covers the type-specific panels.
         gbDummyBox.BringToFront()
-        Dim SignalItem As New ListViewItem(temp)
+        Dim SignalItem As New ListViewItem(row)
         List_CAN_Signal.Items.Add(SignalItem)
         Dim LastIndex As Integer = List_CAN_Signal.Items.IndexOf(SignalItem)
         List_CAN_Signal.Items(LastIndex).Selected = True

@@ -257,9 +257,8 @@ Partial Public Class Form1
     End Sub
     Private Sub TB_Signal_Bit_Length_TextChanged(sender As Object, e As EventArgs) Handles TB_Signal_Bit_Length.TextChanged
         TB_Signal_Bit_Length.BackColor = Color.FromArgb(224, 224, 224)
-        Dim numericValue As Long
-        If HEX_DEC_CHECK(TB_Signal_Bit_Length.Text, numericValue) Then
-            Dim SignalBitLength As Long = numericValue
+        Dim SignalBitLength As Long
+        If HEX_DEC_CHECK(TB_Signal_Bit_Length.Text, SignalBitLength) Then
             Dim LSBindex As Integer
             Dim bits_rollout() As Integer
             Select Case data_notation
@@ -327,9 +326,8 @@ Partial Public Class Form1
     End Sub
     Private Sub TB_Signal_Startup_Value_TextChanged(sender As Object, e As EventArgs) Handles TB_Signal_Startup_Value.TextChanged
         TB_Signal_Startup_Value.BackColor = Color.FromArgb(224, 224, 224)
-        Dim numericValue As Long
-        If HEX_DEC_CHECK(TB_Signal_Startup_Value.Text, numericValue) Then
-            Dim SignalStartupValue As Long = numericValue
+        Dim SignalStartupValue As Long
+        If HEX_DEC_CHECK(TB_Signal_Startup_Value.Text, SignalStartupValue) Then
 
             ' The limit is the largest unsigned value that fits in the signal's stored bit length,
             ' not the value now typed in the bit length box. For example, 8 bits gives 2^8 - 1 =
